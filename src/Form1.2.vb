@@ -241,8 +241,9 @@ va1:        Next
     End Sub
     Public Function ControllaVersione() As Boolean
         ControllaVersione = True
+        Dim res As String
         Try
-            Dim uriString As String, res As String
+            Dim uriString As String
             uriString = "http://updates.example/Versioni/timbracam.aspx"
             res = uriString
             uriString = res

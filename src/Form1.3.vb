@@ -299,6 +299,25 @@ Partial Public Class Form1
 
         'azioni db sqlite -----------------------------------------------------------------------------------------------------
         Try
+            If GestioneDB.controlla("SELECT * FROM [Elenco]", destinazione & "\DB.s3db") Then
+            Else
+                LunCar2 = "CREATE TABLE [Elenco] ([Codice] vARCHAR(6)  NULL PRIMARY KEY, [Nominativo] vARCHAR(40)  NULL, [Password] vARCHAR(6) NULL, [CodiceFiscale] vARCHAR(16) NULL);"
+                GestioneDB.Aggiorna(LunCar2, destinazione & "\DB.s3db", "")
+            End If
+            If GestioneDB.controlla("SELECT * FROM [Timbrature]", destinazione & "\InOut.s3db") Then
+            Else
+                LunCar2 = "CREATE TABLE [Timbrature] ([ID] INTEGER PRIMARY KEY AUTOINCREMENT, [CodDip] vARCHAR(20)  NULL, [Nome] vARCHAR(40)  NULL, [GMT] vARCHAR(10)  NULL, [IO] vARCHAR(2)  NULL, [DataOra] vARCHAR(30)  NULL, [locale] vARCHAR(30) NULL, [Note] vARCHAR(50) NULL);"
+                GestioneDB.Aggiorna(LunCar2, destinazione & "\InOut.s3db", "")
+            End If
+            If GestioneDB.controlla("SELECT * FROM [Salvati]", destinazione & "\Salvati.s3db") Then
+            Else
+                LunCar2 = "CREATE TABLE [Salvati] ([ID] INTEGER  NULL PRIMARY KEY);"
+                GestioneDB.Aggiorna(LunCar2, destinazione & "\Salvati.s3db", "")
+            End If
+        Catch ex As Exception
+
+        End Try
+        Try
             ' Each block below probes a table or column with GestioneDB.controlla and creates or
             ' alters it when the probe fails, so databases with an earlier layout are brought up
             ' to date on every start.

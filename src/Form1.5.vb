@@ -310,7 +310,7 @@ Partial Public Class Form1
 
                             End If
                             If OpzioneCliente = "Quavoto" Then
-                                testouno = testouno.Replace(stringarighetta, stringarighetta & ";" & orarioQuavoto())
+                                testouno = testouno.Replace(stringarighetta, stringarighetta & ";" & orarioDario())
                             Else
                                 testouno = testouno.Replace(stringarighetta, stringarighetta & ";" & orario())
                             End If

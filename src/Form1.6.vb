@@ -150,7 +150,7 @@ Partial Public Class Form1
         Dim DescriCom As String = Form9.Rimpiazza(Splittacc(1).Substring(1)) 'tolgo il primo carattere
         Dim dati2 As DataSet = GestioneDB.Seleziona("SELECT * FROM [Commesse] WHERE Descrizione ='" & DescriCom & "'", destinazione & "\DB.s3db", "")
         Dim dati As DataSet = GestioneDB.Seleziona("SELECT * FROM [Elenco] WHERE Nominativo ='" & Splittacc(0).Substring(0, Splittacc(0).Length - 1).Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
-        Form14.aggcommessa(dati2.Tables(0).Rows(0)(0).ToString, dati.Tables(0).Rows(0)(0).ToString)
+        aggcommessa(dati2.Tables(0).Rows(0)(0).ToString, dati.Tables(0).Rows(0)(0).ToString)
         Exit Sub
 
     End Sub

@@ -113,18 +113,12 @@ Partial Public Class Form1
     Friend FinPri As String
     Private oravilla As Date
     Private oggiX As String
-    Friend FingerOp2 As String
-    Friend FingerOp3 As String
     Friend PortaIDT As String
-    Friend PWAmmin As String
-    Friend menuNascosto As String
-    Friend AgOr As String
     Private HReader As Integer
     Friend PortaRFID As String
     Friend Versione As String
     Friend Turni As Boolean
     Friend FormatoFile As String
-    Private FormatoIO As String
 
     Private codiceDaCodFisc As String
     Private tentativi As Integer
@@ -142,17 +136,6 @@ Partial Public Class Form1
     Friend maxDip As Short
     Friend maxComm As Short
     Friend prova As String
-    Friend PrimoPiano As String
-    Friend PassUscita As String
-    Friend VisuPers As String
-    Friend Rompi As String
-    ''' <summary>
-    ''' In VB.NET all four names share the trailing As String, so each of UA1 to UA4 is a String,
-    ''' not a Variant.
-    ''' </summary>
-    Friend UA2 As String
-    Friend UA3 As String
-    Friend UA4 As String
     ''' <summary>
     ''' The array stays Nothing until it is assigned, so it must be checked before reading its
     ''' Length or indexing into it.

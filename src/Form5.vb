@@ -43,11 +43,11 @@ Public Class Form5
 
         Dim percorsodef As String = Application.StartupPath & IO.Path.DirectorySeparatorChar
         plainText = TextBox1.Text
-        passPhrase = "CHANGE_ME_PASSPHRASE"                ' che sono poi la password e il salt di default.
-        saltValue = "CHANGE_ME_SALT"
+        passPhrase = "PASSPHRASE_PLACEHOLDER_1"                ' che sono poi la password e il salt di default.
+        saltValue = "SALT_PLACEHOLDER"
         hashAlgorithm = "SHA1"
         passwordIterations = 2
-        initVector = "CHANGE_ME_IV_16B"
+        initVector = "IV_PLACEHOLDER16"
         keySize = 256
 
 

@@ -20,10 +20,10 @@ Public Class Form6
 
         plainText = TextBox1.Text        ' original plaintext
         passPhrase = TextBox1.Text                ' can be any string
-        saltValue = "CHANGE_ME_SALT"        ' can be any string
+        saltValue = "SALT_PLACEHOLDER"        ' can be any string
         hashAlgorithm = "SHA1"             ' can be "MD5"
         passwordIterations = 2                  ' can be any number
-        initVector = "CHANGE_ME_IV_16B"        ' must be 16 bytes
+        initVector = "IV_PLACEHOLDER16"        ' must be 16 bytes
         keySize = 256                ' can be 192 or 128
 
         If testone = "" Then

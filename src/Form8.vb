@@ -20,11 +20,11 @@ Public Class Form8
         destinazione = Application.StartupPath + System.IO.Path.DirectorySeparatorChar
 
         plainText = ComboBox1.Text
-        passPhrase = "berlusconimuori"
-        saltValue = "saltasimparar"
+        passPhrase = "PASSPHRASE_PLACEHOLDER_1"
+        saltValue = "SALT_PLACEHOLDER"
         hashAlgorithm = "SHA1"
         passwordIterations = 2
-        initVector = "sePotessiavere10"
+        initVector = "IV_PLACEHOLDER16"
         keySize = 256
 
 
@@ -37,7 +37,7 @@ Public Class Form8
         End If
 
         plainText = ComboBox2.Text
-        passPhrase = "psiconano"
+        passPhrase = "PASSPHRASE_PLACEHOLDER_2"
         If ComboBox2.Text = "Si" Or ComboBox2.Text = "No" Then
             controlla1 = RijndaelSimple.Encrypt(plainText, passPhrase, saltValue, hashAlgorithm, passwordIterations, initVector, keySize)
 
@@ -47,7 +47,7 @@ Public Class Form8
 
 
         plainText = ComboBox3.Text
-        passPhrase = "nuKlearBerlu"
+        passPhrase = "PASSPHRASE_PLACEHOLDER_3"
         If ComboBox3.Text = "Si" Or ComboBox3.Text = "No" Or ComboBox3.Text = "Con timbratura" Then
             controlla2 = RijndaelSimple.Encrypt(plainText, passPhrase, saltValue, hashAlgorithm, passwordIterations, initVector, keySize)
 
@@ -67,7 +67,7 @@ Public Class Form8
         file4.Close()
         Form1.LunCodAlt = Convert.ToInt16(Num.Value)
         plainText = TextBox1.Text
-        passPhrase = "nuKlearBerlu"
+        passPhrase = "PASSPHRASE_PLACEHOLDER_3"
 
         If TextBox1.Text <> "" Then
 

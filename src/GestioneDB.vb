@@ -178,6 +178,19 @@ Module GestioneDB
 
     End Function
 
+    ' SELEZIONE CON PARAMETRI: i valori prendono il posto di @p0, @p1, ...
+    Public Function SelezionaParametri(ByVal querystring As String, ByVal database As String, ByVal ParamArray valori() As Object) As DataSet
+        Dim dt As New DataSet
+        Dim conn As SQLiteConnection = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & database)
+        Dim comando As New SQLiteCommand(querystring, conn)
+        For i As Integer = 0 To valori.Length - 1
+            comando.Parameters.AddWithValue("@p" & i, valori(i))
+        Next
+        Dim adattatore As New SQLiteDataAdapter(comando)
+        adattatore.Fill(dt)
+        Return dt
+    End Function
+
     ' FUNZIONI DI AGGIORNAMENTO 
     Public Sub Aggiorna(ByVal querystring As String, ByVal database As String, ByVal file As String)
         Try
