@@ -104,6 +104,8 @@ Partial Public Class Form1
             Label3.ForeColor = Color.White
             Label3.Text = "codice Errato o superamento limite versione Free"
             centra(Label3, 132)
+            Timer3.Stop()
+            TextBox1.ReadOnly = False
             TextBox1.Text = ""
             GoTo 17
         Else
