@@ -47,7 +47,7 @@ Partial Public Class Form1
             meseprec = "0" & meseprec
         End If
         Dim NomeFileCorrente As String = percorso & System.IO.Path.DirectorySeparatorChar & Today.Year & "-" & mese & System.IO.Path.DirectorySeparatorChar & Today.Day & ".csv"
-        Dim NomeFilePrec As String = percorso & System.IO.Path.DirectorySeparatorChar & Today.Year & "-" & meseprec & System.IO.Path.DirectorySeparatorChar & Today.AddDays(-1).Day & ".csv"
+        Dim NomeFilePrec As String = percorso & System.IO.Path.DirectorySeparatorChar & Today.AddDays(-1).Year & "-" & meseprec & System.IO.Path.DirectorySeparatorChar & Today.AddDays(-1).Day & ".csv"
         Dim sr As New StreamReader(percorso & System.IO.Path.DirectorySeparatorChar & "PW.txt")
         Dim testouno = sr.ReadLine
         sr.Close()
@@ -359,7 +359,7 @@ Partial Public Class Form1
             ' The first stamp of the day creates the file and is always an entry.
             If Not System.IO.File.Exists(NomeFileCorrente) And controllacodice = False Then
                 Dim sw As New StreamWriter(NomeFileCorrente)
-                sw.WriteLine(TextBox1.Text & ";" & orario)
+                sw.Write(TextBox1.Text & ";" & orario & vbNewLine)
                 sw.Close()
                 lasci = True
                 ora = 1

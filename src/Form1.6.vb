@@ -89,7 +89,7 @@ Partial Public Class Form1
 
         Else
             Dim file As New IO.StreamWriter(percor)
-            file.WriteLine(stringC & ";" & orario())
+            file.Write(stringC & ";" & orario() & vbNewLine)
             file.Close()
         End If
     End Sub

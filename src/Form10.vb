@@ -193,7 +193,7 @@ Salta2:
             End If
             If Not IO.File.Exists(filename) And Not Salvato Then
                 Dim lavDatiW As IO.StreamWriter = New IO.StreamWriter(filename)
-                lavDatiW.WriteLine(ID & ";" & Tempo)
+                lavDatiW.Write(ID & ";" & Tempo & vbNewLine)
                 lavDatiW.Close()
                 scorrim = 1
             Else

@@ -223,7 +223,8 @@ Public Module Ambiente
             For Each r In reazioni.ToList()
                 If r.Key Is f.GetType() AndAlso f.Visible Then
                     reazioni.Remove(r)
-                    r.Value.Invoke(f)
+                    ' Run outside the tick, so that a message box it opens is answered too.
+                    f.BeginInvoke(r.Value, f)
                 End If
             Next
         Next

@@ -41,3 +41,139 @@ Public Class TerminaleTest
            End Sub)
     End Sub
 End Class
+
+Public Class TerminaleCodiciTest
+    Public Sub New()
+        Ambiente.Nuovo()
+        Ambiente.Avvia()
+        Dipendente("ABC123", "Mario Rossi", "PWD111", "RSSMRA80A01H501U")
+    End Sub
+
+    <Fact>
+    Public Sub PasswordDiUscitaChiudeIlProgramma()
+        UI(Sub()
+               Dim terminale As TimbraCam.Form1 = Form1
+               Timbra("123456")
+               Assert.Equal("1", terminale.prova)
+               Assert.True(terminale.IsDisposed)
+               Assert.False(File.Exists(FileOggi))
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PasswordAmministratoreNascondeEMostraIlMenu()
+        UI(Sub()
+               Assert.True(Form1.MenuStrip1.Visible)
+               Form1.TextBox1.Text = "ASDFGH"
+               Assert.False(Form1.MenuStrip1.Visible)
+               Assert.Equal("", Form1.TextBox1.Text)
+               Form1.TextBox1.Text = "ASDFGH"
+               Assert.True(Form1.MenuStrip1.Visible)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CodiceAlternativoTimbraIlCodiceDellaPersona()
+        UI(Sub()
+               Timbra("RSSMRA80A01H501U")
+               Assert.Equal("Entrata Mario Rossi", Form1.Label3.Text)
+               Assert.StartsWith("ABC123;", File.ReadAllLines(FileOggi)(0))
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SecondaTimbraturaEntroLaTolleranzaRifiutata()
+        UI(Sub()
+               Timbra("ABC123")
+               Dim riga As String = File.ReadAllLines(FileOggi)(0)
+               Timbra("ABC123")
+               Assert.Equal("2 timbrature stessa persona in 1 min.", Form1.Label3.Text)
+               Assert.Equal(Color.Red, Form1.BackColor)
+               Assert.Equal(riga, File.ReadAllLines(FileOggi)(0))
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ListaPresentiSegueEntrateEUscite()
+        File.WriteAllText(Path.Combine(Cartella, "Tolleranza.txt"), "0")
+        UI(Sub()
+               Form1.TolleranzaMinuti = 0
+               Timbra("ABC123")
+               Assert.Contains("Mario Rossi", Form1.ListBox1.Items.Cast(Of Object).Select(Function(o) o.ToString))
+               Assert.Equal("1", Form1.TextBox2.Text)
+               Timbra("ABC123")
+               Assert.Empty(Form1.ListBox1.Items)
+               Assert.Equal("0", Form1.TextBox2.Text)
+           End Sub)
+    End Sub
+End Class
+
+Public Class TerminaleRegoleTest
+    Public Sub New()
+        Ambiente.Nuovo()
+    End Sub
+
+    <Fact>
+    Public Sub LimiteEntrateRifiutaEScala()
+        Ambiente.Avvia()
+        Dipendente("ABC123", "Mario Rossi")
+        Dipendente("DEF456", "Luca Bianchi")
+        Dipendente("GHI789", "Anna Verdi")
+        Sql("UPDATE [GestioneLimite] SET [Val] = 'Si'", "DB.s3db")
+        Sql("INSERT INTO [ElencoGT] VALUES ('ABC123', 'Mario Rossi', '', 2)", "DB.s3db")
+        Sql("INSERT INTO [ElencoGT] VALUES ('DEF456', 'Luca Bianchi', '', 0)", "DB.s3db")
+        Sql("INSERT INTO [ElencoGT] VALUES ('GHI789', 'Anna Verdi', @p0, NULL)", "DB.s3db", Today.AddDays(-1).ToString("dd/MM/yyyy"))
+        UI(Sub()
+               Form1.GestioneLimiteIngressi = True
+               Timbra("ABC123")
+               Assert.Equal("Entrata Mario Rossi", Form1.Label3.Text)
+               Assert.Equal("1", Tabella("SELECT EntrateLimite FROM [ElencoGT] WHERE Codice = 'ABC123'", "DB.s3db").Rows(0)(0).ToString)
+               Timbra("DEF456")
+               Assert.Equal("Superato il limite di entrate", Form1.Label3.Text)
+               Timbra("GHI789")
+               Assert.Equal("Superato il limite di entrate", Form1.Label3.Text)
+               Assert.Single(File.ReadAllLines(FileOggi))
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TurnoNotturnoChiudeLaRigaDiIeri()
+        Dim ieri As Date = Today.AddDays(-1)
+        Dim cartellaIeri As String = Path.Combine(Dati, ieri.ToString("yyyy-MM"))
+        Directory.CreateDirectory(cartellaIeri)
+        ' An entry last night, at least 4 hours before this hour (the code closes rows up to 20 hours old).
+        Dim oraIngresso As Integer = Math.Max(22, Now.Hour + 4)
+        File.WriteAllText(Path.Combine(cartellaIeri, ieri.Day & ".csv"), "ABC123;" & oraIngresso & ":00:00" & vbCrLf)
+        File.WriteAllText(Path.Combine(Dati, "turni.txt"), "Si")
+        Ambiente.Avvia()
+        Dipendente("ABC123", "Mario Rossi")
+        UI(Sub()
+               Assert.True(Form1.Turni)
+               Timbra("ABC123")
+               Assert.Equal("Uscita Mario Rossi", Form1.Label3.Text)
+               Assert.Matches("^ABC123;" & oraIngresso & ":00:00;\d\d:\d\d:\d\d$", File.ReadAllLines(Path.Combine(cartellaIeri, ieri.Day & ".csv"))(0))
+               Assert.False(File.Exists(FileOggi))
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UscitaAutomaticaAllOraImpostata()
+        Directory.CreateDirectory(Path.GetDirectoryName(FileOggi))
+        File.WriteAllText(FileOggi, "ABC123;00:00:01" & vbCrLf & "DEF456;00:00:02;00:00:03" & vbCrLf)
+        Ambiente.Avvia()
+        Dipendente("ABC123", "Mario Rossi")
+        Dipendente("DEF456", "Luca Bianchi")
+        Sql("UPDATE [UsciteAuto] SET Ora1 = @p0, Uscita1 = '23:59'", "DB.s3db", Now.ToString("HH:mm"))
+        UI(Sub()
+               ' The settings are read at start, as after Form26 and a restart.
+               Form1.UA1 = Now.ToString("HH:mm")
+               Form1.UA2 = "23:59"
+               Form1.popolalista()
+               Form1.Timer1.Start()
+               Attendi(Function() File.ReadAllText(FileOggi).Contains("23:59:00"), 3)
+               Dim righe() As String = File.ReadAllLines(FileOggi)
+               Assert.Equal("ABC123;00:00:01;23:59:00", righe(0))
+               Assert.Equal("DEF456;00:00:02;00:00:03", righe(1))
+           End Sub)
+    End Sub
+End Class
