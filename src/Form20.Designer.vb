@@ -166,7 +166,7 @@ Partial Class Form20
         ShowInTaskbar = False
         TopMost = True
         Me.Name = "Form20"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Tastierino"
         Me.ResumeLayout(False)
         Me.PerformLayout()

@@ -392,7 +392,7 @@ uscita:
                 PictureBox1.Image = generatedCode
                 Dim nomefile As String = stringamaiuscola & "-" & DataGridView1.SelectedRows(i).Cells(1).Value.ToString
 
-                PictureBox1.Image.Save(TextBox1.Text & "\" & nomefile & ".jpg")
+                PictureBox1.Image.Save(TextBox1.Text & IO.Path.DirectorySeparatorChar & nomefile & ".jpg")
             Next
             MsgBox("Operazione Terminata")
         Catch ex As Exception
@@ -427,7 +427,7 @@ uscita:
                 Dim generatedCode As System.Drawing.Bitmap = generataQR.Write(stringamaiuscola)
                 PictureBox1.Image = generatedCode
                 Dim nomefile As String = stringamaiuscola & "-" & DataGridView1.Rows(i).Cells(1).Value.ToString
-                PictureBox1.Image.Save(TextBox1.Text & "\" & nomefile & ".jpg")
+                PictureBox1.Image.Save(TextBox1.Text & IO.Path.DirectorySeparatorChar & nomefile & ".jpg")
             Next
             MsgBox("Operazione Terminata")
         Catch ex As Exception

@@ -254,6 +254,7 @@ Public Module Ambiente
         For Each nome As String In {"dest.txt", "Impostazioni.txt", "luncod.txt", "Tolleranza.txt", "Camma.txt", "Display.txt", "OpCommessa.txt", "TimbraturaPercorso.txt", "TimbraturaPers.txt", "foto.txt", "è64.txt"}
             File.Delete(Path.Combine(Cartella, nome))
         Next
+        If Directory.Exists(Path.Combine(Cartella, "webcam")) Then Directory.Delete(Path.Combine(Cartella, "webcam"), True)
         If Directory.Exists(Dati) Then Directory.Delete(Dati, True)
         Directory.CreateDirectory(Dati)
         File.WriteAllText(Path.Combine(Dati, "PW.txt"), "123456")
