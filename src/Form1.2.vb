@@ -405,8 +405,8 @@ va1:        Next
             sr.Close()
         End If
         '---------------------
-        If File.Exists(destinazione & System.IO.Path.DirectorySeparatorChar & "InOut.txt") Then
-            Dim sr As New StreamReader(destinazione & System.IO.Path.DirectorySeparatorChar & "InOut.txt")
+        If File.Exists(destinazione & System.IO.Path.DirectorySeparatorChar & "inout.txt") Then
+            Dim sr As New StreamReader(destinazione & System.IO.Path.DirectorySeparatorChar & "inout.txt")
             InOutID = sr.ReadLine
             sr.Close()
             testone = InOutID

@@ -230,8 +230,34 @@ Public Module Ambiente
         Next
     End Sub
 
-    ''' <summary>A fresh program folder: shipped files only, no settings, no forms open.</summary>
-    Public Sub Nuovo()
+    Public Const PortaInOut As Integer = 18180
+    Public Const PortaSntp As Integer = 18223
+    Private servizio As Process
+
+    ''' <summary>The InOut stand-in's folder (what it is given, and the stamps it stores).</summary>
+    Public ReadOnly Property InOut As String
+        Get
+            Return Path.Combine(Cartella, "inout")
+        End Get
+    End Property
+
+    ''' <summary>Starts the online services' stand-in once; the program reaches it through http_proxy.</summary>
+    Private Sub AvviaServizio()
+        If servizio IsNot Nothing Then Return
+        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & PortaInOut)
+        Directory.CreateDirectory(InOut)
+        Dim info As New ProcessStartInfo("mono", "InOutServer.exe --porta " & PortaInOut & " --porta-sntp " & PortaSntp & " --cartella " & InOut)
+        info.UseShellExecute = False
+        info.WorkingDirectory = Cartella
+        info.RedirectStandardOutput = True
+        servizio = Process.Start(info)
+        servizio.BeginOutputReadLine()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub(o, e) servizio.Kill()
+        Thread.Sleep(1500)
+    End Sub
+
+    ''' <summary>Closes every form and drops the default instances, as after the program ends.</summary>
+    Public Sub Chiudi()
         UI(Sub()
                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                    f.Dispose()
@@ -248,6 +274,17 @@ Public Module Ambiente
                reazioni.Clear()
                Risposta = DialogResult.Yes
            End Sub)
+    End Sub
+
+    ''' <summary>A fresh program folder: shipped files only, no settings, no forms open.</summary>
+    Public Sub Nuovo()
+        AvviaServizio()
+        Chiudi()
+        For Each f As String In Directory.GetFiles(InOut)
+            File.Delete(f)
+        Next
+        Environment.SetEnvironmentVariable("TIMBRACAM_SNTP_HOST", Nothing)
+        Environment.SetEnvironmentVariable("TIMBRACAM_SNTP_PORT", Nothing)
         If amminOriginale Is Nothing Then amminOriginale = File.ReadAllText(Path.Combine(Cartella, "Ammin.txt"))
         File.WriteAllText(Path.Combine(Cartella, "Ammin.txt"), amminOriginale)
         File.WriteAllText(Path.Combine(Cartella, "sb.txt"), "")
@@ -260,6 +297,12 @@ Public Module Ambiente
         File.WriteAllText(Path.Combine(Dati, "PW.txt"), "123456")
         File.WriteAllText(Path.Combine(Dati, "Elenco.csv"), "")
         TimbraCam.Module2.PresentiOnline = ""
+    End Sub
+
+    ''' <summary>Ends the program and starts it again on the same files.</summary>
+    Public Sub Riavvia()
+        Chiudi()
+        Avvia()
     End Sub
 
     ''' <summary>Starts the terminal as Module1.Main does (tray icon, then Form1).</summary>
