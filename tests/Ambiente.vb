@@ -356,3 +356,16 @@ Public Module Ambiente
         Return Now.AddMinutes(-minutiFa).ToString("HH:mm:ss")
     End Function
 End Module
+
+Public Module Amministrazione
+    ''' <summary>An Amministratore menu entry through the password gate (Form6), as a user does it.</summary>
+    Public Sub Amministra(ByVal voce As ToolStripMenuItem, Optional ByVal password As String = "ASDFGH")
+        voce.PerformClick()
+        Form6.TextBox1.Text = password
+        Form6.Button1.PerformClick()
+    End Sub
+
+    Public Function Righe(ByVal lista As ListBox) As List(Of String)
+        Return lista.Items.Cast(Of Object).Select(Function(o) o.ToString).ToList()
+    End Function
+End Module
