@@ -369,3 +369,16 @@ Public Module Amministrazione
         Return lista.Items.Cast(Of Object).Select(Function(o) o.ToString).ToList()
     End Function
 End Module
+
+''' <summary>Each test starts on a fresh program folder and ends with the program closed.</summary>
+Public MustInherit Class ProvaTimbraCam
+    Implements IDisposable
+
+    Protected Sub New()
+        Ambiente.Nuovo()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ambiente.Chiudi()
+    End Sub
+End Class

@@ -1,8 +1,9 @@
 Imports System.Reflection
 
 Public Class InOutTest
+    Inherits ProvaTimbraCam
+
     Public Sub New()
-        Ambiente.Nuovo()
         File.WriteAllText(Path.Combine(InOut, "elenco.csv"), "ABC123;Mario Rossi;RSSMRA80A01H501U" & vbCrLf & "DEF456;Luca Bianchi;" & vbCrLf)
         Ambiente.Avvia()
     End Sub

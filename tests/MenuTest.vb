@@ -1,6 +1,7 @@
 Public Class MenuTest
+    Inherits ProvaTimbraCam
+
     Public Sub New()
-        Ambiente.Nuovo()
         Ambiente.Avvia()
     End Sub
 

@@ -1,6 +1,7 @@
 Public Class TerminaleFormTest
+    Inherits ProvaTimbraCam
+
     Public Sub New()
-        Ambiente.Nuovo()
         File.WriteAllText(Path.Combine(Cartella, "Tolleranza.txt"), "0")
         Ambiente.Avvia()
         Dipendente("ABC123", "Mario Rossi", "PWD111")

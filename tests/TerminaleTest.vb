@@ -1,7 +1,5 @@
 Public Class TerminaleTest
-    Public Sub New()
-        Ambiente.Nuovo()
-    End Sub
+    Inherits ProvaTimbraCam
 
     <Fact>
     Public Sub PrimoAvvioCreaLeTabelle()
@@ -43,8 +41,9 @@ Public Class TerminaleTest
 End Class
 
 Public Class TerminaleCodiciTest
+    Inherits ProvaTimbraCam
+
     Public Sub New()
-        Ambiente.Nuovo()
         Ambiente.Avvia()
         Dipendente("ABC123", "Mario Rossi", "PWD111", "RSSMRA80A01H501U")
     End Sub
@@ -109,9 +108,7 @@ Public Class TerminaleCodiciTest
 End Class
 
 Public Class TerminaleRegoleTest
-    Public Sub New()
-        Ambiente.Nuovo()
-    End Sub
+    Inherits ProvaTimbraCam
 
     <Fact>
     Public Sub LimiteEntrateRifiutaEScala()

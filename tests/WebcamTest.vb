@@ -1,7 +1,5 @@
 Public Class WebcamTest
-    Public Sub New()
-        Ambiente.Nuovo()
-    End Sub
+    Inherits ProvaTimbraCam
 
     ''' <summary>The QR pictures the way a user makes them: Form9's button for all employees.</summary>
     Private Sub QrNellaWebcam()
