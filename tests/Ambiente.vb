@@ -206,6 +206,13 @@ Public Module Ambiente
         Return condizione()
     End Function
 
+    ''' <summary>When a form whose type has this name (a dialog of the toolkit) is open, runs the action on it once.</summary>
+    Public Sub QuandoApertoNome(ByVal tipo As String, ByVal azione As Action(Of Form))
+        reazioni.Add(New KeyValuePair(Of Type, Action(Of Form))(Nothing, Sub(f)
+                                                                             If f.GetType().Name = tipo Then azione(f) Else QuandoApertoNome(tipo, azione)
+                                                                         End Sub))
+    End Sub
+
     ''' <summary>When a form of type T is open, runs the action on it once.</summary>
     Public Sub QuandoAperto(Of T As Form)(ByVal azione As Action(Of T))
         reazioni.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) azione(CType(f, T))))
@@ -221,7 +228,7 @@ Public Module Ambiente
                 Exit For
             End If
             For Each r In reazioni.ToList()
-                If r.Key Is f.GetType() AndAlso f.Visible Then
+                If (r.Key Is f.GetType() OrElse (r.Key Is Nothing AndAlso f.GetType().Name.EndsWith("Form"))) AndAlso f.Visible Then
                     reazioni.Remove(r)
                     ' Run outside the tick, so that a message box it opens is answered too.
                     f.BeginInvoke(r.Value, f)

@@ -49,7 +49,14 @@ Public Class AmministrazioneTest
         UI(Sub()
                Amministra(Form1.ModificaPercorsoToolStripMenuItem)
                Assert.Equal(Dati, Form5.TextBox1.Text)
-               Form5.TextBox1.Text = altrove
+               ' The folder dialog answers with the folder it was given.
+               For Each scelta As String In {Cartella, altrove}
+                   QuandoApertoNome("DialogForm", Sub(f) f.Close())
+                   Form5.FolderBrowserDialog1.SelectedPath = scelta
+                   Form5.Button1.PerformClick()
+               Next
+               Assert.Contains("Il percorso selezionato non è corretto. Selezionare la cartella 'GiorniPresenze'.", Messaggi)
+               Assert.Equal(altrove, Form5.TextBox1.Text)
                Form5.Button2.PerformClick()
                Assert.Contains("Percorso modificato correttamente", Messaggi)
            End Sub)
@@ -206,6 +213,7 @@ Public Class AmministrazioneTest
     Public Sub LimitiTimbratureSalvatiEApplicati()
         Dipendente("ABC123", "Mario Rossi")
         Dipendente("DEF456", "Luca Bianchi")
+        Dipendente("GHI789", "Anna Verdi")
         UI(Sub()
                Amministra(Form1.GestioneLimiteTimbratureperAssociazioniPalestreEccToolStripMenuItem)
                Assert.Equal("Non attivo", Form30.ComboBox1.Text)
@@ -226,15 +234,25 @@ Public Class AmministrazioneTest
                Form30.CodiceTextBox.Text = "DEF456"
                Form30.EntrateLimiteTextBox.Text = "0"
                Form30.Button4.PerformClick()
+               ' From a file of names, codes or alternative codes (the file dialog answers with the file it was given).
+               File.WriteAllText(Path.Combine(Dati, "limiti.txt"), "anna verdi" & vbCrLf & "XYZ999")
+               Form30.DataLimiteTextBox.Text = "01012020"
+               Form30.EntrateLimiteTextBox.Text = ""
+               QuandoApertoNome("DialogForm", Sub(f) f.Close())
+               Form30.OFD1.FileName = Path.Combine(Dati, "limiti.txt")
+               Form30.Button3.PerformClick()
                Form30.Close()
            End Sub)
         Dim limiti As DataTable = Tabella("SELECT Codice, EntrateLimite FROM [ElencoGT] ORDER BY Codice", "DB.s3db")
         Assert.Equal({"ABC123", "5"}, limiti.Rows(0).ItemArray.Select(Function(o) o.ToString))
         Assert.Equal({"DEF456", "0"}, limiti.Rows(1).ItemArray.Select(Function(o) o.ToString))
+        Assert.Equal("01/01/2020", Tabella("SELECT DataLimite FROM [ElencoGT] WHERE Codice = 'GHI789'", "DB.s3db").Rows(0)(0))
         Ambiente.Riavvia()
         UI(Sub()
                Assert.True(Form1.GestioneLimiteIngressi)
                Timbra("DEF456")
+               Assert.Equal("Superato il limite di entrate", Form1.Label3.Text)
+               Timbra("GHI789")
                Assert.Equal("Superato il limite di entrate", Form1.Label3.Text)
                Timbra("ABC123")
                Assert.Equal("Entrata Mario Rossi", Form1.Label3.Text)

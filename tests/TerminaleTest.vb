@@ -174,3 +174,44 @@ Public Class TerminaleRegoleTest
            End Sub)
     End Sub
 End Class
+
+Public Class ChiusuraTest
+    Inherits ProvaTimbraCam
+
+    <Fact>
+    Public Sub ChiusuraChiedeConferma()
+        File.WriteAllText(Path.Combine(Cartella, "Tolleranza.txt"), "0")
+        Ambiente.Avvia()
+        UI(Sub()
+               Form1.PassUscita = "No"
+               Dim terminale As TimbraCam.Form1 = Form1
+               terminale.Close()
+               Assert.Contains("Vuoi chiudere l'applicativo?", Messaggi)
+               Assert.True(terminale.IsDisposed)
+           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChiusuraConPassUscitaRiavviaIlProgramma()
+        Ambiente.Avvia()
+        UI(Sub() Form1.Close())
+        ' The program starts itself again: a new Timbracam.exe process.
+        Dim nuovo As Integer = 0
+        Dim limite As DateTime = Now.AddSeconds(15)
+        While nuovo = 0 And Now < limite
+            For Each d As String In Directory.GetDirectories("/proc")
+                Dim pid As Integer
+                If Integer.TryParse(Path.GetFileName(d), pid) AndAlso pid <> Process.GetCurrentProcess().Id Then
+                    Try
+                        If File.ReadAllText(Path.Combine(d, "cmdline")).Contains(Path.Combine(Cartella, "Timbracam.exe")) Then nuovo = pid
+                    Catch ex As Exception
+                    End Try
+                End If
+            Next
+            Threading.Thread.Sleep(200)
+        End While
+        Assert.NotEqual(0, nuovo)
+        Process.GetProcessById(nuovo).Kill()
+        Assert.Empty(Messaggi)
+    End Sub
+End Class
