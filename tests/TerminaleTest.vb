@@ -3,9 +3,13 @@ Public Class TerminaleTest
 
     <Fact>
     Public Sub PrimoAvvioCreaLeTabelle()
+        File.WriteAllText(Path.Combine(Dati, "avvisi.rtf"), "{\rtf1\ansi Riunione alle 15\par}")
         Ambiente.Avvia()
         UI(Sub()
                Assert.True(Form1.Visible)
+               Assert.True(TimbraCam.Module1.nfiIcona.Visible)
+               Assert.Equal("Riunione alle 15", Form1.RichTextBox1.Text.Trim())
+               Assert.True(Attendi(Function() Form1.Label2.Text = Now.ToString("HH:mm:ss"), 3))
                Assert.Equal(0, Tabella("SELECT * FROM [Elenco]", "DB.s3db").Rows.Count)
                Assert.Equal(8, Tabella("SELECT * FROM [Timbrature]", "InOut.s3db").Columns.Count)
                Assert.Equal(0, Tabella("SELECT * FROM [Salvati]", "Salvati.s3db").Rows.Count)
