@@ -20,7 +20,6 @@ Public Class Form27
         Dim codice As String = ComboBox1.Text.Split(" "c)(0)
         Dim giorno As Date = DateTimePicker1.Value.Date
         Dim sep As String = Form1.separatoree
-        If sep = "" Then sep = ":"
         Dim orario As String = DateTimePicker2.Value.ToString("HH") & sep & DateTimePicker2.Value.ToString("mm") & sep & DateTimePicker2.Value.ToString("ss")
         Dim cartella As String = Form1.destinazione & Path.DirectorySeparatorChar & giorno.ToString("yyyy-MM")
         If Not Directory.Exists(cartella) Then Directory.CreateDirectory(cartella)

@@ -12,9 +12,8 @@ Public Module Ambiente
     Private uiThread As Thread
     Private WithEvents risponditore As System.Windows.Forms.Timer
     Public ReadOnly Messaggi As New List(Of String)
-    ''' <summary>Answer given to the next message boxes (Yes/OK by default).</summary>
-    Public Risposta As DialogResult = DialogResult.Yes
-    Private ReadOnly reazioni As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    ' Actions to run on a form once it is open, by the name of the form's type.
+    Private ReadOnly reazioni As New List(Of KeyValuePair(Of String, Action(Of Form)))
     Private amminOriginale As String
 
     Public ReadOnly Property Cartella As String
@@ -206,16 +205,14 @@ Public Module Ambiente
         Return condizione()
     End Function
 
-    ''' <summary>When a form whose type has this name (a dialog of the toolkit) is open, runs the action on it once.</summary>
+    ''' <summary>When a form whose type has this name (e.g. a toolkit dialog) is open, runs the action on it once.</summary>
     Public Sub QuandoApertoNome(ByVal tipo As String, ByVal azione As Action(Of Form))
-        reazioni.Add(New KeyValuePair(Of Type, Action(Of Form))(Nothing, Sub(f)
-                                                                             If f.GetType().Name = tipo Then azione(f) Else QuandoApertoNome(tipo, azione)
-                                                                         End Sub))
+        reazioni.Add(New KeyValuePair(Of String, Action(Of Form))(tipo, azione))
     End Sub
 
     ''' <summary>When a form of type T is open, runs the action on it once.</summary>
     Public Sub QuandoAperto(Of T As Form)(ByVal azione As Action(Of T))
-        reazioni.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) azione(CType(f, T))))
+        QuandoApertoNome(GetType(T).Name, Sub(f) azione(CType(f, T)))
     End Sub
 
     Private Sub risponditore_Tick(sender As Object, e As EventArgs) Handles risponditore.Tick
@@ -223,12 +220,12 @@ Public Module Ambiente
             If f.GetType().Name = "MessageBoxForm" Then
                 Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Messaggi.Add(CStr(campo.GetValue(f)))
-                f.DialogResult = Risposta
+                f.DialogResult = DialogResult.Yes
                 f.Close()
                 Exit For
             End If
             For Each r In reazioni.ToList()
-                If (r.Key Is f.GetType() OrElse (r.Key Is Nothing AndAlso f.GetType().Name.EndsWith("Form"))) AndAlso f.Visible Then
+                If r.Key = f.GetType().Name AndAlso f.Visible Then
                     reazioni.Remove(r)
                     ' Run outside the tick, so that a message box it opens is answered too.
                     f.BeginInvoke(r.Value, f)
@@ -279,7 +276,6 @@ Public Module Ambiente
                Next
                Messaggi.Clear()
                reazioni.Clear()
-               Risposta = DialogResult.Yes
            End Sub)
     End Sub
 
@@ -359,9 +355,6 @@ Public Module Ambiente
         End Get
     End Property
 
-    Public Function Ora(ByVal minutiFa As Integer) As String
-        Return Now.AddMinutes(-minutiFa).ToString("HH:mm:ss")
-    End Function
 End Module
 
 Public Module Amministrazione
@@ -371,10 +364,6 @@ Public Module Amministrazione
         Form6.TextBox1.Text = password
         Form6.Button1.PerformClick()
     End Sub
-
-    Public Function Righe(ByVal lista As ListBox) As List(Of String)
-        Return lista.Items.Cast(Of Object).Select(Function(o) o.ToString).ToList()
-    End Function
 End Module
 
 ''' <summary>Each test starts on a fresh program folder and ends with the program closed.</summary>
