@@ -87,10 +87,12 @@ Public Class TerminaleCodiciTest
     <Fact>
     Public Sub SecondaTimbraturaEntroLaTolleranzaRifiutata()
         UI(Sub()
+               ' The tolerance counts whole minutes: 5, so that two quick stamps never straddle it.
+               Form1.TolleranzaMinuti = 5
                Timbra("ABC123")
                Dim riga As String = File.ReadAllLines(FileOggi)(0)
                Timbra("ABC123")
-               Assert.Equal("2 timbrature stessa persona in 1 min.", Form1.Label3.Text)
+               Assert.Equal("2 timbrature stessa persona in 5 min.", Form1.Label3.Text)
                Assert.Equal(Color.Red, Form1.BackColor)
                Assert.Equal(riga, File.ReadAllLines(FileOggi)(0))
            End Sub)
@@ -171,7 +173,11 @@ Public Class TerminaleRegoleTest
                Form1.UA2 = "23:59"
                Form1.popolalista()
                Form1.Timer1.Start()
-               Attendi(Function() File.ReadAllText(FileOggi).Contains("23:59:00"), 3)
+               ' Kept at the current minute, so that a minute turning over doesn't skip the check.
+               Attendi(Function()
+                           Form1.UA1 = Now.ToString("HH:mm")
+                           Return File.ReadAllText(FileOggi).Contains("23:59:00")
+                       End Function, 3)
                Dim righe() As String = File.ReadAllLines(FileOggi)
                Assert.Equal("ABC123;00:00:01;23:59:00", righe(0))
                Assert.Equal("DEF456;00:00:02;00:00:03", righe(1))
