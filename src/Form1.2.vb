@@ -313,6 +313,7 @@ va1:        Next
             nfiIcona.Visible = False
             nfiIcona = Nothing
             Application.Exit()
+            Exit Sub
         Else
             If PassUscita = "Si" Then
                 Dim percorso As String = Application.StartupPath & System.IO.Path.DirectorySeparatorChar & "Timbracam.exe"

@@ -56,7 +56,19 @@ Public Class TerminaleCodiciTest
     Public Sub PasswordDiUscitaChiudeIlProgramma()
         UI(Sub()
                Dim terminale As TimbraCam.Form1 = Form1
-               Timbra("123456")
+               ' The message loop as Module1.Main runs it: it must end by itself once the password is typed.
+               Dim ancoraInEsecuzione As Boolean = False
+               Dim limite As New System.Windows.Forms.Timer With {.Interval = 10000}
+               AddHandler limite.Tick, Sub()
+                                           limite.Stop()
+                                           ancoraInEsecuzione = True
+                                           Application.ExitThread()
+                                       End Sub
+               limite.Start()
+               terminale.BeginInvoke(Sub() terminale.TextBox1.Text = "123456")
+               Application.Run()
+               limite.Stop()
+               Assert.False(ancoraInEsecuzione)
                Assert.Equal("1", terminale.prova)
                Assert.True(terminale.IsDisposed)
                Assert.False(File.Exists(FileOggi))
