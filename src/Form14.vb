@@ -30,6 +30,7 @@ Public Class Form14
     End Sub
 
     Private Sub Form14_FormClosed(sender As System.Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        TextBox1.Text = ""
         Form1.TextBox1.Text = ""
         Form1.popolalista()
         Form1.riparti()

@@ -28,6 +28,24 @@ Public Class TerminaleFormTest
     End Sub
 
     <Fact>
+    Public Sub DuePersoneApronoDueCommesseUnaDopoLAltra()
+        Sql("INSERT INTO [Commesse] VALUES ('JOB001', 'Montaggio', '')", "DB.s3db")
+        Sql("INSERT INTO [Commesse] VALUES ('JOB002', 'Collaudo', '')", "DB.s3db")
+        UI(Sub()
+               For Each commessa As String() In {New String() {"JOB001", "ABC123"}, New String() {"JOB002", "111222"}}
+                   ' Typed as a user does: after what the box holds, up to its 6 characters.
+                   QuandoAperto(Of TimbraCam.Form14)(Sub(f)
+                                                         f.TextBox1.Text = (f.TextBox1.Text & commessa(1)).Substring(0, 6)
+                                                         If f.Visible Then f.Close()
+                                                     End Sub)
+                   Form1.TextBox1.Text = commessa(0)
+               Next
+           End Sub)
+        Assert.StartsWith("ABC123;", File.ReadAllLines(Path.Combine(Dati, "Commesse", "JOB001.csv"))(0))
+        Assert.StartsWith("111222;", File.ReadAllLines(Path.Combine(Dati, "Commesse", "JOB002.csv"))(0))
+    End Sub
+
+    <Fact>
     Public Sub CommessaConCodicePersonaleErratoNonScriveNulla()
         Sql("INSERT INTO [Commesse] VALUES ('JOB001', 'Montaggio', '')", "DB.s3db")
         UI(Sub()
