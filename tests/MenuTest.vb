@@ -93,21 +93,6 @@ Public Class MenuTest
     End Sub
 
     <Fact>
-    Public Sub PercorsoFileAlternativoSalvato()
-        Dim percorso As String = Path.Combine(Dati, "personalizzato.txt")
-        UI(Sub()
-               Form1.Menu2.PerformClick()
-               Form21.TextBox1.Text = ""
-               Form21.Button2.PerformClick()
-               Assert.Contains("Selezionare il file di timbratura personalizzato", Messaggi)
-               Form21.TextBox1.Text = percorso
-               Form21.Button2.PerformClick()
-               Assert.Equal(percorso, Form1.FormatoFile)
-           End Sub)
-        Assert.Equal(percorso, File.ReadAllLines(Path.Combine(Cartella, "TimbraturaPercorso.txt"))(0))
-    End Sub
-
-    <Fact>
     Public Sub AggiuntaTimbraturaInOrdineNellaRigaDellaPersona()
         Dipendente("ABC123", "Mario Rossi")
         Dipendente("DEF456", "Luca Bianchi")
@@ -154,5 +139,33 @@ Public Class MenuTest
                TimbraCam.Module1.mnuCont1.PerformClick()
                Assert.True(Form1.Visible)
            End Sub)
+    End Sub
+End Class
+
+Public Class PercorsoFileAlternativoTest
+    Inherits ProvaTimbraCam
+
+    <Fact>
+    Public Sub TimbraturaNelFileAlternativoNelFormatoSalvato()
+        Dim percorso As String = Path.Combine(Dati, "personalizzato.txt")
+        File.WriteAllText(Path.Combine(Cartella, "TimbraturaPers.txt"), "*cod*;*gg**mm*;*oo**mi*;*io*" & vbCrLf & "IU" & vbCrLf)
+        ' Licensed copies only: the test stands behind the check, as controllaPassword2 leaves a licensed copy.
+        UI(Sub() Form1.Versione = "1")
+        ' With no path saved yet, the start asks for it (Form21).
+        QuandoAperto(Of TimbraCam.Form21)(Sub(f)
+                                              f.Button2.PerformClick()
+                                              f.TextBox1.Text = percorso
+                                              f.Button2.PerformClick()
+                                          End Sub)
+        Ambiente.Avvia()
+        Dipendente("ABC123", "Mario Rossi")
+        UI(Sub()
+               Assert.Equal({"Inserire il percorso del file di timbratura personalizzato", "Selezionare il file di timbratura personalizzato", "Percorso modificato correttamente"}, Messaggi)
+               Assert.True(Form1.Menu2.Visible)
+               Timbra("ABC123")
+               Assert.Equal("Entrata Mario Rossi", Form1.Label3.Text)
+           End Sub)
+        Assert.Equal(percorso, File.ReadAllLines(Path.Combine(Cartella, "TimbraturaPercorso.txt"))(0))
+        Assert.Matches("^ABC123;" & Today.ToString("ddMM") & ";\d{4};I$", File.ReadAllLines(percorso)(0))
     End Sub
 End Class
