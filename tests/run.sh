@@ -4,9 +4,4 @@ set -e
 cd "$(dirname "$0")"
 dotnet build -v q -nologo Tests.vbproj
 cd bin/Debug/net48
-# The tests start the online services' stand-in (InOutServer.exe) themselves; end any left over.
-pkill -f "InOutServer.exe --porta 18180" || true
-status=0
-LANG=it_IT.UTF-8 MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x800x24" mono xunit.console.exe Tests.dll -parallel none -noappdomain "$@" || status=$?
-pkill -f "InOutServer.exe --porta 18180" || true
-exit $status
+LANG=it_IT.UTF-8 MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x800x24" mono xunit.console.exe Tests.dll -parallel none -noappdomain "$@"
