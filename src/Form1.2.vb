@@ -65,13 +65,13 @@ Partial Public Class Form1
                 area = New Rectangle(CInt(resultPoint.X), area.Y, area.Width + area.X - CInt(resultPoint.X), area.Height)
             End If
             If resultPoint.X > area.Right Then
-                area = New Rectangle(area.X, area.Y, area.Width + CInt(resultPoint.X) - area.X, area.Height)
+                area = New Rectangle(area.X, area.Y, CInt(resultPoint.X) - area.X, area.Height)
             End If
             If resultPoint.Y < area.Top Then
                 area = New Rectangle(area.X, CInt(resultPoint.Y), area.Width, area.Height + area.Y - CInt(resultPoint.Y))
             End If
             If resultPoint.Y > area.Bottom Then
-                area = New Rectangle(area.X, area.Y, area.Width, area.Height + CInt(resultPoint.Y) - area.Y)
+                area = New Rectangle(area.X, area.Y, area.Width, CInt(resultPoint.Y) - area.Y)
             End If
         Next resultPoint
         Using g As Graphics = Me.PictureBox1.CreateGraphics()
@@ -132,8 +132,10 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ShowFrame(ByVal frame As Bitmap)
-        ' Show new frame into picturebox:
+        ' Show new frame into picturebox, and release the one it replaces:
+        Dim precedente As Image = PictureBox1.Image
         PictureBox1.Image = frame
+        If precedente IsNot Nothing Then precedente.Dispose()
     End Sub
 
     Private Sub DecodeBarcode()
@@ -159,15 +161,15 @@ Partial Public Class Form1
         ' Prevents: Invalid cross-thread access:
         Me.currentResult = result
         Dim times As String
-        times = CStr(Now.Hour) & CStr(Now.Minute)
+        times = Now.ToString("HHmm")
         If Not result.Text = ultimoCodice Then
             ultimoCodice = result.Text
-            ultimatimbr = CStr(Now.Hour) & CStr(Now.Minute)
+            ultimatimbr = Now.ToString("HHmm")
             Me.TextBox1.Text = result.Text
         Else
             If Not ultimatimbr = times Then
                 ultimoCodice = result.Text
-                ultimatimbr = CStr(Now.Hour) & CStr(Now.Minute)
+                ultimatimbr = Now.ToString("HHmm")
                 Me.TextBox1.Text = result.Text
             End If
         End If
@@ -226,10 +228,11 @@ va2:            Dim sql As String = "SELECT * FROM [Elenco] WHERE Codice = '" & 
                     End If
                 End If
 va1:        Next
-            Dim fairfield As New StreamWriter(destinazione & "\Elenco.csv")
             Dim ds1 As DataSet = GestioneDB.Seleziona("SELECT * FROM [Elenco]", destinazione & "\DB.s3db", "")
+            Dim righeElenco As Integer = ds1.Tables(0).Rows.Count
+            Dim fairfield As New StreamWriter(destinazione & "\Elenco.csv")
             Dim i As Short
-            For i = 0 To ds1.Tables(0).Rows.Count - 1
+            For i = 0 To righeElenco - 1
                 fairfield.WriteLine(ds1.Tables(0).Rows(i).Item(0) & ";" & ds1.Tables(0).Rows(i).Item(1))
             Next
             fairfield.Close()
@@ -325,20 +328,25 @@ va1:        Next
             End If
         End If
         If chiusura = True Then Exit Sub
-        If (MsgBox("Vuoi chiudere l'applicativo?", MsgBoxStyle.YesNo)) = MsgBoxResult.Yes Then
-            If InOut Then
-                Dim sw As New StreamWriter(destinazione & System.IO.Path.DirectorySeparatorChar & "CH.txt", False)
-                sw.WriteLine("SI")
-                sw.Close()
-            End If
-            Try
-                nfiIcona.Visible = False
-                nfiIcona = Nothing
-            Catch ex As Exception
-
-            End Try
-            Application.Exit()
+        ' Reached only after Form1_Closing had the closing confirmed.
+        If InOut Then
+            Dim sw As New StreamWriter(destinazione & System.IO.Path.DirectorySeparatorChar & "CH.txt", False)
+            sw.WriteLine("SI")
+            sw.Close()
         End If
+        Try
+            nfiIcona.Visible = False
+            nfiIcona = Nothing
+        Catch ex As Exception
+
+        End Try
+        chiusura = True
+        Application.Exit()
+    End Sub
+    Private Sub Form1_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        ' Asked while the window can still stay open: No cancels the closing.
+        If prova = "1" Or PassUscita = "Si" Or chiusura = True Then Exit Sub
+        If (MsgBox("Vuoi chiudere l'applicativo?", MsgBoxStyle.YesNo)) <> MsgBoxResult.Yes Then e.Cancel = True
     End Sub
     Public Sub centra(ByVal controllo As Control)
         Dim wd As Integer, pos As Integer

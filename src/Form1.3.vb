@@ -250,6 +250,7 @@ Partial Public Class Form1
                         Dim prcs As New Process()
                         Dim CartellaAgg As String = destinazione & "\InOutAgg.exe"
                         prcs.StartInfo.FileName = CartellaAgg
+                        If IO.File.Exists(CartellaAgg) Then prcs.Start()
                     Else
                         ' When a process named InOutAgg is already running, CH.txt in the data
                         ' folder is overwritten with NO.

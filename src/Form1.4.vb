@@ -37,7 +37,8 @@ Partial Public Class Form1
                 GoTo C
             Else
                 percorso2 = path + System.IO.Path.DirectorySeparatorChar & Today.AddDays(-1).Year & "-" & giornoAttuale & System.IO.Path.DirectorySeparatorChar & Today.AddDays(-1).Day & ".csv"
-
+                ' With neither file there is nobody to list; the job files are still read.
+                If Not System.IO.File.Exists(percorso2) Then GoTo D
                 sr = New System.IO.StreamReader(percorso2)
                 contenuto = sr.ReadToEnd
                 sr.Close()
@@ -78,6 +79,8 @@ Partial Public Class Form1
                     End If
 
                 Next
+                ' Today's file does not exist yet: only yesterday's rows are listed.
+                GoTo D
             End If
 
             '###############################################################
@@ -108,6 +111,7 @@ Partial Public Class Form1
                 End If
             Next
             '##########################################################
+        D:
 
 
             If System.IO.Directory.Exists(path & "\Commesse") Then
@@ -132,6 +136,8 @@ Partial Public Class Form1
                             For ji = 0 To (ListBox1.Items.Count - 1)
                                 If riga(0).Length <> 6 Then riga(0) = riga(0).Substring(1)
                                 ds = GestioneDB.Seleziona("SELECT * FROM [Elenco] WHERE Codice ='" & riga(0).Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
+                                ' A code no longer in Elenco has no entry in the list.
+                                If ds.Tables(0).Rows.Count = 0 Then Exit For
                                 Dim nome As String = ds.Tables(0).Rows(0).Item(1).ToString
                                 ' Matching on a substring lets entries already carrying a suffix
                                 ' still be found; a later job file overwrites an earlier label.
@@ -141,7 +147,8 @@ Partial Public Class Form1
                                     commessa = commessa.Replace(".csv", "")
                                     Dim dsd As DataSet = GestioneDB.Seleziona("SELECT * FROM [Commesse] WHERE Codice ='" & commessa.Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
 
-                                    ListBox1.Items(ji) = nome & " - " & dsd.Tables(0).Rows(0).Item(1).ToString
+                                    ' A job file whose job is no longer in Commesse leaves the entry as it is.
+                                    If dsd.Tables(0).Rows.Count <> 0 Then ListBox1.Items(ji) = nome & " - " & dsd.Tables(0).Rows(0).Item(1).ToString
                                 End If
 
                             Next

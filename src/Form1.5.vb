@@ -232,9 +232,9 @@ Partial Public Class Form1
                         ' The code is the text before the first ";". A row with no ";" makes
                         ' Substring throw, and the catch below logs the error.
                         nomefile2 = stringarighetta.Substring(0, stringarighetta.IndexOf(";"))
-                        ' Contains, not equality, is used here. A typed code "12" also matches a
-                        ' row for "123", and the first matching row wins.
-                        If nomefile2.Contains(TextBox1.Text) Then
+                        ' The row's code, without the LF left by the split, must equal the typed
+                        ' code: "12" does not match a row for "123".
+                        If nomefile2.Trim = TextBox1.Text Then
                             verica = True
                             Exit For
                         End If
@@ -388,7 +388,7 @@ Partial Public Class Form1
                         GoTo 17
                     End If
                     nomefile2 = stringarighetta.Substring(0, stringarighetta.IndexOf(";"))
-                    If nomefile2.Contains(TextBox1.Text) Then
+                    If nomefile2.Trim = TextBox1.Text Then
                         verica = True
                         Exit For
                     End If
@@ -451,9 +451,9 @@ Partial Public Class Form1
                         Dim sw As New StreamWriter(NomeFileCorrente)
                         sw.Write(testouno)
                         sw.Close()
-                        lasci = True
-                        ' ora = 0 stops both the entry/exit display and the InOut insert further
-                        ' down for a rejected repeat.
+                        ' ora = 0 and lasci False stop the entry/exit display, the custom stamp
+                        ' record and the InOut insert further down for a rejected repeat.
+                        lasci = False
                         ora = 0
                         Me.BackColor = Color.Red
                         Label2.ForeColor = Color.White
@@ -579,8 +579,8 @@ Partial Public Class Form1
                 tim = "I"
                 centra(Label3)
                 aggiornaLista(nome, True)
-                If ControLimiteVers <> 9999 Then
-                    ' Each entry lowers the stored remaining-entry count by one.
+                If GestioneLimiteIngressi And ControLimiteVers <> 9999 Then
+                    ' With the limits managed, each entry lowers the stored remaining-entry count by one.
                     GestioneDB.Aggiorna("UPDATE [ElencoGT] SET [EntrateLimite] = '" & ControLimiteVers - 1 & "' WHERE [Codice] = '" & TextBox1.Text.Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
                 End If
             ElseIf ora = 2 Or ora = 4 Or ora = 6 Or ora = 8 Or ora = 10 Or ora = 12 Then

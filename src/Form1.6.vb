@@ -181,7 +181,7 @@ Partial Public Class Form1
                     Next
                     If tr = False Then ListBox1.Items.Add(nome)
                 Else        'tolgo dalla lista di quelli in azienda
-                    For j As Short = 0 To ListBox1.Items.Count - 1
+                    For j As Short = ListBox1.Items.Count - 1 To 0 Step -1
 
                         If ListBox1.Items(j).IndexOf(nome) <> -1 Then
                             If ListBox1.Items(j).ToString = nome Then

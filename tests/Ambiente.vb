@@ -12,6 +12,8 @@ Public Module Ambiente
     Private uiThread As Thread
     Private WithEvents risponditore As System.Windows.Forms.Timer
     Public ReadOnly Messaggi As New List(Of String)
+    ' How the message boxes are answered.
+    Public Risposta As DialogResult = DialogResult.Yes
     ' Actions to run on a form once it is open, by the name of the form's type.
     Private ReadOnly reazioni As New List(Of KeyValuePair(Of String, Action(Of Form)))
     Private amminOriginale As String
@@ -220,7 +222,7 @@ Public Module Ambiente
             If f.GetType().Name = "MessageBoxForm" Then
                 Dim campo As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Messaggi.Add(CStr(campo.GetValue(f)))
-                f.DialogResult = DialogResult.Yes
+                f.DialogResult = Risposta
                 f.Close()
                 Exit For
             End If
@@ -276,6 +278,7 @@ Public Module Ambiente
                Next
                Messaggi.Clear()
                reazioni.Clear()
+               Risposta = DialogResult.Yes
            End Sub)
     End Sub
 
@@ -300,6 +303,8 @@ Public Module Ambiente
         File.WriteAllText(Path.Combine(Dati, "PW.txt"), "123456")
         File.WriteAllText(Path.Combine(Dati, "Elenco.csv"), "")
         TimbraCam.Module2.PresentiOnline = ""
+        ' The stamps already sent today, as a new start of the program knows them: none.
+        GetType(TimbraCam.Form1).Assembly.GetType("TimbraCam.Module2").GetField("GiàControllati", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, "*")
     End Sub
 
     ''' <summary>Ends the program and starts it again on the same files.</summary>

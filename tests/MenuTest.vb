@@ -164,8 +164,12 @@ Public Class PercorsoFileAlternativoTest
                Assert.True(Form1.Menu2.Visible)
                Timbra("ABC123")
                Assert.Equal("Entrata Mario Rossi", Form1.Label3.Text)
+               ' A repeat within the tolerance is refused: nothing in the custom file either.
+               Form1.TolleranzaMinuti = 5
+               Timbra("ABC123")
+               Assert.Equal(Color.Red, Form1.BackColor)
            End Sub)
         Assert.Equal(percorso, File.ReadAllLines(Path.Combine(Cartella, "TimbraturaPercorso.txt"))(0))
-        Assert.Matches("^ABC123;" & Today.ToString("ddMM") & ";\d{4};I$", File.ReadAllLines(percorso)(0))
+        Assert.Matches("^ABC123;" & Today.ToString("ddMM") & ";\d{4};I$", Assert.Single(File.ReadAllLines(percorso)))
     End Sub
 End Class

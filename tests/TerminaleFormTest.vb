@@ -28,6 +28,22 @@ Public Class TerminaleFormTest
     End Sub
 
     <Fact>
+    Public Sub CommessaInListaSenzaIlFileDiOggi()
+        ' Only yesterday's file: both are still in from last night, Mario Rossi on a job.
+        Dim ieri As Date = Today.AddDays(-1)
+        Directory.CreateDirectory(Path.Combine(Dati, ieri.ToString("yyyy-MM")))
+        File.WriteAllText(Path.Combine(Dati, ieri.ToString("yyyy-MM"), ieri.Day & ".csv"), "ABC123;22:00:00" & vbCrLf & "111222;22:00:00" & vbCrLf)
+        Sql("INSERT INTO [Commesse] VALUES ('JOB001', 'Montaggio', '')", "DB.s3db")
+        Directory.CreateDirectory(Path.Combine(Dati, "Commesse"))
+        ' First the row of a code no longer in Elenco.
+        File.WriteAllText(Path.Combine(Dati, "Commesse", "JOB001.csv"), "ZZZ999;" & Today.ToString("dd/MM/yyyy") & ";08:00:00" & vbCrLf & "ABC123;" & Today.ToString("dd/MM/yyyy") & ";08:00:00" & vbCrLf)
+        UI(Sub()
+               Form1.popolalista()
+               Assert.Equal({"Mario Rossi - Montaggio", "Luca Bianchi"}, Form1.ListBox1.Items.Cast(Of Object).Select(Function(o) o.ToString))
+           End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DuePersoneApronoDueCommesseUnaDopoLAltra()
         Sql("INSERT INTO [Commesse] VALUES ('JOB001', 'Montaggio', '')", "DB.s3db")
         Sql("INSERT INTO [Commesse] VALUES ('JOB002', 'Collaudo', '')", "DB.s3db")

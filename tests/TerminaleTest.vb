@@ -158,7 +158,8 @@ Public Class TerminaleRegoleTest
         Directory.CreateDirectory(cartellaIeri)
         ' An entry last night, at least 4 hours before this hour (the code closes rows up to 20 hours old).
         Dim oraIngresso As Integer = Math.Max(22, Now.Hour + 4)
-        File.WriteAllText(Path.Combine(cartellaIeri, ieri.Day & ".csv"), "ABC123;" & oraIngresso & ":00:00" & vbCrLf)
+        ' Before it, the row of a longer code that contains this one: it stays as it is.
+        File.WriteAllText(Path.Combine(cartellaIeri, ieri.Day & ".csv"), "XABC123;" & oraIngresso & ":00:00" & vbCrLf & "ABC123;" & oraIngresso & ":00:00" & vbCrLf)
         File.WriteAllText(Path.Combine(Dati, "turni.txt"), "Si")
         Ambiente.Avvia()
         Dipendente("ABC123", "Mario Rossi")
@@ -166,9 +167,27 @@ Public Class TerminaleRegoleTest
                Assert.True(Form1.Turni)
                Timbra("ABC123")
                Assert.Equal("Uscita Mario Rossi", Form1.Label3.Text)
-               Assert.Matches("^ABC123;" & oraIngresso & ":00:00;\d\d:\d\d:\d\d$", File.ReadAllLines(Path.Combine(cartellaIeri, ieri.Day & ".csv"))(0))
+               Dim righeIeri() As String = File.ReadAllLines(Path.Combine(cartellaIeri, ieri.Day & ".csv"))
+               Assert.Equal("XABC123;" & oraIngresso & ":00:00", righeIeri(0))
+               Assert.Matches("^ABC123;" & oraIngresso & ":00:00;\d\d:\d\d:\d\d$", righeIeri(1))
                Assert.False(File.Exists(FileOggi))
            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CodiceContenutoInUnAltroHaLaSuaRiga()
+        Directory.CreateDirectory(Path.GetDirectoryName(FileOggi))
+        File.WriteAllText(FileOggi, "XABC123;00:00:01" & vbCrLf)
+        File.WriteAllText(Path.Combine(Cartella, "Tolleranza.txt"), "0")
+        Ambiente.Avvia()
+        Dipendente("ABC123", "Mario Rossi")
+        UI(Sub()
+               Timbra("ABC123")
+               Assert.Equal("Entrata Mario Rossi", Form1.Label3.Text)
+           End Sub)
+        Dim righe() As String = File.ReadAllLines(FileOggi)
+        Assert.Equal("XABC123;00:00:01", righe(0))
+        Assert.Matches("^ABC123;\d\d:\d\d:\d\d$", righe(1))
     End Sub
 
     <Fact>
@@ -207,8 +226,17 @@ Public Class ChiusuraTest
         UI(Sub()
                Form1.PassUscita = "No"
                Dim terminale As TimbraCam.Form1 = Form1
+               ' No: the window stays open, and QR codes are still read.
+               Risposta = DialogResult.No
                terminale.Close()
-               Assert.Contains("Vuoi chiudere l'applicativo?", Messaggi)
+               Assert.Equal({"Vuoi chiudere l'applicativo?"}, Messaggi)
+               Assert.False(terminale.IsDisposed)
+               Assert.True(terminale.Visible)
+               Dim lettore As Threading.Thread = CType(GetType(TimbraCam.Form1).GetField("decodingThread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(terminale), Threading.Thread)
+               Assert.True(lettore.IsAlive)
+               Risposta = DialogResult.Yes
+               terminale.Close()
+               Assert.Equal(2, Messaggi.Count)
                Assert.True(terminale.IsDisposed)
            End Sub)
     End Sub

@@ -26,6 +26,10 @@ Public Class WebcamTest
                Attendi(Function() Not Form1.Timer3.Enabled AndAlso Not Form1.TextBox1.ReadOnly)
                Assert.StartsWith("ABC123;", File.ReadAllLines(FileOggi)(0))
                Assert.NotNull(Form1.PictureBox1.Image)
+               ' Each new frame releases the one it replaces.
+               Dim primo As Image = Form1.PictureBox1.Image
+               Assert.True(Attendi(Function() Form1.PictureBox1.Image IsNot primo, 5))
+               Assert.Throws(Of ArgumentException)(Function() primo.Width)
            End Sub)
     End Sub
 
