@@ -6,7 +6,7 @@ Public Class Form10
         Dim righeAll() As String
 
         Dim subdirs() As String
-        Dim indSubD As Short
+        Dim indSubD As Integer
 
         Dim Riepilogo As String
         Riepilogo = Form1.destinazione & System.IO.Path.DirectorySeparatorChar & "Riepilogo.txt"
@@ -14,7 +14,7 @@ Public Class Form10
             Dim righe As IO.StreamReader
             righe = New IO.StreamReader(Riepilogo)
             ReDim righeAll(0)
-            Dim indRighe As Short = 0
+            Dim indRighe As Integer = 0
             'cancello le cartelle
             subdirs = IO.Directory.GetDirectories(Form1.destinazione) 'Array delle subdir
             For indSubD = 0 To UBound(subdirs)
@@ -37,10 +37,11 @@ Public Class Form10
                 indRighe += 1
 Salta2:
             Loop While Not righe.EndOfStream
+            righe.Close()
 
             Dim righeRid As String = ""
 
-            For indice As Short = 1 To UBound(righeAll)
+            For indice As Integer = 1 To UBound(righeAll)
                 If righeAll(indice - 1).Substring(22, 1) = "0" Then
                     If righeAll(indice).Substring(22, 1) = "0" Then
                         righeRid = righeRid & righeAll(indice - 1) & "*;"
@@ -52,7 +53,7 @@ Salta2:
                 End If
             Next
             PB1.Maximum = UBound(righeAll)
-            For indice As Short = 0 To UBound(righeAll)
+            For indice As Integer = 0 To UBound(righeAll)
                 PB1.Value = indice
                 Call esegui(righeAll(indice))
             Next
@@ -83,7 +84,7 @@ Salta2:
             campiRighe = codici.Split(";"c)
             Return campiRighe
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         Return Nothing
     End Function
@@ -155,7 +156,7 @@ Salta2:
                 For indice = 0 To righe.Length - 2
                     rigaVar = righe(indice).ToString
                     rigaID = rigaVar.Substring(0, rigaVar.IndexOf(";"))
-                    If rigaID.Contains(ID) Then
+                    If rigaID.Trim = ID Then
                         Esistente = True
                         Exit For
                     End If
@@ -207,7 +208,7 @@ Salta2:
                     For indice = 0 To righe.Length - 2
                         rigaVar = righe(indice).ToString
                         rigaID = rigaVar.Substring(0, rigaVar.IndexOf(";"))
-                        If rigaID.Contains(ID) Then
+                        If rigaID.Trim = ID Then
                             Esistente = True
                             Exit For
                         End If

@@ -118,7 +118,7 @@ Public Class Form13
         Try
             ' The catch also covers the case with no selected row, where SelectedRows(0) fails.
             For i As Int16 = 0 To DataGridView1.ColumnCount - 1
-                ins1(DataGridView1.Columns(i).HeaderText, DataGridView1.SelectedRows(0).Cells(i).Value)
+                ins1(DataGridView1.Columns(i).HeaderText, Convert.ToString(DataGridView1.SelectedRows(0).Cells(i).Value))
             Next
         Catch ex As Exception
 

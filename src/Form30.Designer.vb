@@ -205,7 +205,7 @@ Partial Class Form30
         '
         'OFD1
         '
-        Me.OFD1.Filter = "*.txt)|*.csv"
+        Me.OFD1.Filter = "*.txt)|*.txt"
         '
         'Button6
         '

@@ -329,7 +329,7 @@ Public Class Form30
             Exit Sub
         End If
 
-        OFD1.ShowDialog()
+        If OFD1.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         If OFD1.FileName = "" Then
             Exit Sub
@@ -342,7 +342,7 @@ Public Class Form30
 
         Do
             riga = letto.ReadLine
-
+            If riga Is Nothing Then Exit Do
 
 
             Dim trovato As Boolean = False

@@ -117,6 +117,7 @@ Public Class Form8
             MsgBox("Impostazioni modificate correttamente")
             Form1.PrimoPiano = ComboBox1.Text
             Form1.PassUscita = ComboBox2.Text
+            Form1.contimbratura = False
             If ComboBox3.Text = "Si" Then
                 Form1.GroupBox1.Visible = True
             ElseIf ComboBox3.Text = "Con timbratura" Then

@@ -113,6 +113,8 @@ Public Class Form9
         End Try
     End Sub
     Public Sub DaDBaCSV()
+        ' Without the list read from the database, Elenco.csv is left as it is.
+        If anniset Is Nothing Then Exit Sub
         Dim scrittore As New IO.StreamWriter(Form1.destinazione & "\Elenco.csv")
         For i = 0 To anniset.Tables(0).Rows.Count - 1
             scrittore.WriteLine(anniset.Tables(0).Rows(i)(0) & ";" & anniset.Tables(0).Rows(i)(1))

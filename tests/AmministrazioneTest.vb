@@ -150,6 +150,14 @@ Public Class AmministrazioneTest
         Assert.Equal({"DEF456", "Luca Neri", "", ""}, elenco.Rows(1).ItemArray.Select(Function(o) o.ToString))
         Assert.Equal(2, elenco.Rows.Count)
         Assert.Equal({"ABC123;Mario Rossi", "DEF456;Luca Neri"}, File.ReadAllLines(Path.Combine(Dati, "Elenco.csv")))
+        ' The database can't be read: the form says so, and Elenco.csv stays as it is.
+        File.WriteAllText(Path.Combine(Dati, "DB.s3db"), "non è un database")
+        UI(Sub()
+               Amministra(Form1.ModificaElencoPersonaleToolStripMenuItem)
+               Form9.Close()
+               Assert.Contains("Il percorso del database è errato", Messaggi)
+           End Sub)
+        Assert.Equal({"ABC123;Mario Rossi", "DEF456;Luca Neri"}, File.ReadAllLines(Path.Combine(Dati, "Elenco.csv")))
     End Sub
 
     <Fact>
@@ -234,12 +242,19 @@ Public Class AmministrazioneTest
                Form30.CodiceTextBox.Text = "DEF456"
                Form30.EntrateLimiteTextBox.Text = "0"
                Form30.Button4.PerformClick()
-               ' From a file of names, codes or alternative codes (the file dialog answers with the file it was given).
+               ' From a file of names, codes or alternative codes, chosen in the file dialog.
                File.WriteAllText(Path.Combine(Dati, "limiti.txt"), "anna verdi" & vbCrLf & "XYZ999")
                Form30.DataLimiteTextBox.Text = "01012020"
                Form30.EntrateLimiteTextBox.Text = ""
+               QuandoApertoNome("DialogForm", Sub(f)
+                                                  Dim campo = Function(nome As String) GetType(FileDialog).GetField(nome, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Form30.OFD1)
+                                                  CType(campo("fileNameComboBox"), ComboBox).Text = Path.Combine(Dati, "limiti.txt")
+                                                  CType(campo("openSaveButton"), Button).PerformClick()
+                                              End Sub)
+               Form30.Button3.PerformClick()
+               ' The dialog cancelled: the file chosen before is not applied again.
+               Form30.DataLimiteTextBox.Text = "02022020"
                QuandoApertoNome("DialogForm", Sub(f) f.Close())
-               Form30.OFD1.FileName = Path.Combine(Dati, "limiti.txt")
                Form30.Button3.PerformClick()
                Form30.Close()
            End Sub)
@@ -289,6 +304,18 @@ Public Class AmministrazioneTest
         Assert.Equal("True", File.ReadAllLines(Path.Combine(Cartella, "OpCommessa.txt"))(0))
         Ambiente.Riavvia()
         UI(Sub() Assert.True(Form1.CommessaLunga))
+        ' A row without an alternative code (NULL) shows an empty box, not the previous row's code.
+        Sql("UPDATE [Commesse] SET CodiceAlternativo = 'ALT001' WHERE Codice = 'JOB001'", "DB.s3db")
+        Sql("UPDATE [Commesse] SET CodiceAlternativo = NULL WHERE Codice = 'JOB003'", "DB.s3db")
+        UI(Sub()
+               Form1.GestioneCommesseToolStripMenuItem.PerformClick()
+               Dim riga = Function(codice As String) Form13.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells(0).Value.ToString = codice)
+               Form13.DataGridView1.CurrentCell = riga("JOB001").Cells(0)
+               Assert.Equal("ALT001", Form13.CodiceAlternativoTextBox.Text)
+               Form13.DataGridView1.CurrentCell = riga("JOB003").Cells(0)
+               Assert.Equal("JOB003", Form13.CodiceTextBox.Text)
+               Assert.Equal("", Form13.CodiceAlternativoTextBox.Text)
+           End Sub)
     End Sub
 
     <Fact>
@@ -309,5 +336,12 @@ Public Class AmministrazioneTest
                Form10.Button1.PerformClick()
            End Sub)
         Assert.Equal(attese, File.ReadAllLines(FileOggi))
+        ' Without the staff list nothing can be rebuilt, and the user is told.
+        File.Delete(Path.Combine(Dati, "Elenco.csv"))
+        UI(Sub()
+               Amministra(Form1.RicreaTimbratureToolStripMenuItem)
+               Form10.Button1.PerformClick()
+               Assert.Contains(Messaggi, Function(m) m.Contains("Elenco.csv"))
+           End Sub)
     End Sub
 End Class
