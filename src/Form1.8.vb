@@ -78,6 +78,7 @@ Partial Public Class Form1
         Try
             response = httpRequest.GetResponse()
         Catch myexx As System.Net.WebException
+            If myexx.Response IsNot Nothing Then myexx.Response.Close()
             risposta = "Errore di rete"
 
             Dim traccia As New StackTrace(myexx, True)
@@ -117,6 +118,7 @@ Partial Public Class Form1
             metodo = risposta.Split("#"c)
 
         Catch myexx As System.Exception
+            response.Close()
             risposta = "Errore di rete"
 
             Dim traccia As New StackTrace(myexx, True)
@@ -176,10 +178,10 @@ Partial Public Class Form1
             If metodo(1).IndexOf(",Errore:") = -1 And metodo(1) <> "" Then
 
                 RichTextBox1.Text = metodo(1)
-            ElseIf metodo(0).IndexOf(",Errore:") = 0 Then
+            ElseIf metodo(1).IndexOf(",Errore:") = 0 Then
                 Dim writerz As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
 
-                Dim errore As [String] = Now & " - Errore WEB2 Comunicazione - " + metodo(0) + vbCrLf
+                Dim errore As [String] = Now & " - Errore WEB2 Comunicazione - " + metodo(1) + vbCrLf
                 writerz.WriteLine(errore)
                 writerz.Close()
             End If

@@ -23,7 +23,7 @@ Module GestioneDB
 
         Try
 
-            Dim conn As SQLiteConnection = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & database)
+            Using conn As SQLiteConnection = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & database)
 
             conn.Open()
 
@@ -34,6 +34,7 @@ Module GestioneDB
 
 
             conn.Close()
+            End Using
 
         Catch ex As Exception
 
@@ -195,7 +196,7 @@ Module GestioneDB
     Public Sub Aggiorna(ByVal querystring As String, ByVal database As String, ByVal file As String)
         Try
 
-            Dim conn As SQLiteConnection = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & database)
+            Using conn As SQLiteConnection = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & database)
 
             conn.Open()
 
@@ -205,6 +206,7 @@ Module GestioneDB
             ris = comando.ExecuteNonQuery
 
             conn.Close()
+            End Using
         Catch ex As Exception
             Dim scrittura As New System.IO.StreamWriter(Form1.destinazione & IO.Path.DirectorySeparatorChar & "Errore.txt", True)
             scrittura.WriteLine(ex.ToString)
@@ -221,7 +223,7 @@ Module GestioneDB
         For contatore = 0 To 3
             Try
 
-                Dim conn As SQLiteConnection = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & database)
+                Using conn As SQLiteConnection = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & database)
 
                 conn.Open()
 
@@ -231,8 +233,12 @@ Module GestioneDB
                 ris = comando.ExecuteNonQuery
 
                 conn.Close()
+                End Using
                 Exit For
             Catch ex As Exception
+                ' After the fourth attempt the caller is told that nothing was saved (its log walks
+                ' the stack frames, which the library's own frames don't all name).
+                If contatore = 3 Then Throw New Exception(ex.Message, ex)
                 Threading.Thread.Sleep(357)
             End Try
         Next
@@ -242,7 +248,7 @@ Module GestioneDB
     ' FUNZIONE DA CHIAMARE PER AGGIORNARE IL NOME FOTO IN RIC
     Public Sub AggiornaSenzaBlocco(ByVal querystring As String, ByVal database As String)
 
-        Dim conn As SQLiteConnection = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & database)
+        Using conn As SQLiteConnection = New SQLiteConnection("Providername=System.Data.SQLite;Data Source=" & database)
 
         conn.Open()
 
@@ -253,15 +259,16 @@ Module GestioneDB
 
 
         conn.Close()
+        End Using
 
     End Sub
 
 
     ' FUNZIONI PER INSERIRE IL NUOVO ORDINAMENTO 
-    Public Function nuovo(ByVal dt As DataSet) As Short
+    Public Function nuovo(ByVal dt As DataSet) As Integer
 
         Dim rls As Integer = 0
-        Dim x As Short
+        Dim x As Integer
 
         For x = 0 To dt.Tables(0).Rows.Count - 1
             rls = dt.Tables(0).Rows(x).Item(0)
@@ -275,7 +282,7 @@ Module GestioneDB
     End Function
     Public Function cègià(ByVal dt As DataSet, ByVal indice As Integer) As Boolean
         Dim lRis As Boolean = False
-        Dim x As Short
+        Dim x As Integer
         For x = 0 To dt.Tables(0).Rows.Count - 1
             If CInt(dt.Tables(0).Rows(x).Item(0)) = indice Then
                 lRis = True

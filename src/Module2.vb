@@ -71,7 +71,8 @@ Module Module2
 
         Try
             MyData = GestioneDB.Seleziona("SELECT * FROM [Salvati] Order by ID", cartella + "\Salvati.s3db", "")
-            ultID = MyData.Tables(0).Rows(MyData.Tables(0).Rows.Count - 1).Item(0)
+            ' Read again from the first ID not yet saved: a record the service did not confirm is sent again.
+            ultID = GestioneDB.nuovo(MyData) - 1
         Catch ex As Exception
 
         End Try
@@ -156,7 +157,7 @@ Module Module2
                     End If
 eccolo:
 25:
-                    If GiàControllati.IndexOf("*" & MyData2.Tables(0).Rows(j).Item(0) & "*") = -1 Then
+                    If GiàControllati.IndexOf("*" & MyData2.Tables(0).Rows(j).Item(0) & "*") = -1 And Not GestioneDB.cègià(MyData, MyData2.Tables(0).Rows(j).Item(0)) Then
                         If utente <> "" Or MyData2.Tables(0).Rows(j).Item(7).ToString <> "" Then
                             what = what & MyData2.Tables(0).Rows(j).Item(1) & ";" & MyData2.Tables(0).Rows(j).Item(2) & ";" & MyData2.Tables(0).Rows(j).Item(3) & ";" & MyData2.Tables(0).Rows(j).Item(4) & ";" & giorno & ";" & utente & ";" & MyData2.Tables(0).Rows(j).Item(7).ToString & ","
                         Else
@@ -224,6 +225,7 @@ eccolo:
                 ris = req.GetResponse()
                 GiàControllati = GiàControllati & Errore
             Catch ex As WebException
+                If ex.Response IsNot Nothing Then ex.Response.Close()
                 ril = "Errore di rete"
 
                 Dim objWriter As New System.IO.StreamWriter(System.Windows.Forms.Application.StartupPath & IO.Path.DirectorySeparatorChar & "ErroreIO.txt", True)
@@ -251,6 +253,7 @@ eccolo:
                 Azioni = ril.Split(vbCr)
 
             Catch ex As Exception
+                ris.Close()
                 ril = "Errore di rete"
 
                 Dim objWriter As New System.IO.StreamWriter(System.Windows.Forms.Application.StartupPath & IO.Path.DirectorySeparatorChar & "ErroreIO.txt", True)
@@ -281,12 +284,12 @@ eccolo:
 
                                     ressalvo = False
                                     If MyData2.Tables(0).Rows(k).Item(6).ToString.IndexOf("/") <> -1 Then
-                                        splitrec2 = MyData2.Tables(0).Rows(k).Item(6).ToString.Split(" ")
+                                        splitrec2 = MyData2.Tables(0).Rows(k).Item(6).ToString.Replace(".", ":").Split(" ")
                                         data2 = splitrec2(1)
                                         splitdata2 = data2.Split(":")
                                         ressalvo = True
                                     Else
-                                        splitdata2 = MyData2.Tables(0).Rows(k).Item(6).ToString.Split(":")
+                                        splitdata2 = MyData2.Tables(0).Rows(k).Item(6).ToString.Replace(".", ":").Split(":")
 
                                     End If
 
@@ -346,12 +349,12 @@ nonc:
 
                                         ressalvo = False
                                         If MyData2.Tables(0).Rows(k).Item(6).ToString.IndexOf("/") <> -1 Then
-                                            splitrec2 = MyData2.Tables(0).Rows(k).Item(6).ToString.Split(" ")
+                                            splitrec2 = MyData2.Tables(0).Rows(k).Item(6).ToString.Replace(".", ":").Split(" ")
                                             data2 = splitrec2(1)
                                             splitdata2 = data2.Split(":")
                                             ressalvo = True
                                         Else
-                                            splitdata2 = MyData2.Tables(0).Rows(k).Item(6).ToString.Split(":")
+                                            splitdata2 = MyData2.Tables(0).Rows(k).Item(6).ToString.Replace(".", ":").Split(":")
 
                                         End If
 
@@ -523,6 +526,7 @@ labela:
         Try
             ris = req.GetResponse()
         Catch ex As WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
             ril = "Errore di rete"
 
             Dim objWriter As New System.IO.StreamWriter(System.Windows.Forms.Application.StartupPath & IO.Path.DirectorySeparatorChar & "ErroreIO.txt", True)
@@ -548,6 +552,7 @@ labela:
 
             Azioni = ril.Split(vbCr)
         Catch ex As Exception
+            ris.Close()
             ril = "Errore di rete"
 
             Dim objWriter As New System.IO.StreamWriter(System.Windows.Forms.Application.StartupPath & IO.Path.DirectorySeparatorChar & "ErroreIO.txt", True)

@@ -55,6 +55,39 @@ Public Class InOutTest
     End Sub
 
     <Fact>
+    Public Sub TimbraturaNonConfermataInviataDiNuovo()
+        ConfiguraInOut()
+        ' The service confirmed the second stamp but not the first; the third keeps its time with dots.
+        Dim oggi As String = Today.ToString("dd/MM/yyyy") & If(Now.Hour < 12, " 23", " 00")
+        Dim inserisci As String = "INSERT INTO [Timbrature] (CodDip, Nome, GMT, IO, DataOra, locale) VALUES (@p0, @p1, 'GMT1', @p2, '0', @p3)"
+        Sql(inserisci, "InOut.s3db", "ABC123", "Mario Rossi", "I", oggi & ":00:01")
+        Sql(inserisci, "InOut.s3db", "ABC123", "Mario Rossi", "O", oggi & ":00:02")
+        Sql("INSERT INTO [Salvati] (ID) VALUES (2)", "Salvati.s3db")
+        Sql(inserisci, "InOut.s3db", "DEF456", "Luca Bianchi", "I", oggi & ".00.03")
+        UI(Sub()
+               Form1.Versione = "1"
+               Timbra("ABC123")
+               Assert.True(Attendi(Function() Tabella("SELECT * FROM [Salvati]", "Salvati.s3db").Rows.Count = 4, 15))
+           End Sub)
+        Dim inviate() As String = File.ReadAllLines(Path.Combine(InOut, "timbrature.csv"))
+        Assert.Equal(3, inviate.Length)
+        Assert.Contains("42;ABC123;Mario Rossi;GMT1;I;" & oggi & ":00:01", inviate)
+        Assert.Contains("42;DEF456;Luca Bianchi;GMT1;I;" & oggi & ":00:03", inviate)
+    End Sub
+
+    <Fact>
+    Public Sub TimbraturaNonRegistrataPerInOutSegnalata()
+        ConfiguraInOut()
+        Sql("ALTER TABLE [Timbrature] RENAME TO [Vecchie]", "InOut.s3db")
+        UI(Sub()
+               Form1.Versione = "1"
+               Timbra("ABC123")
+               Assert.Equal("Entrata Mario Rossi", Form1.Label3.Text)
+           End Sub)
+        Assert.Contains("no such table: Timbrature", File.ReadAllText(Path.Combine(Dati, "Errore.txt")))
+    End Sub
+
+    <Fact>
     Public Sub PresentiEAvvisoDalServizio()
         File.WriteAllText(Path.Combine(InOut, "timbrature.csv"), "42;DEF456;Luca Bianchi;GMT1;I;" & Today.ToString("dd/MM/yyyy") & " 00:00:01" & vbCrLf & "42;ABC123;Mario Rossi;GMT1;I;" & Today.ToString("dd/MM/yyyy") & " 00:00:01" & vbCrLf)
         File.WriteAllText(Path.Combine(InOut, "avviso.txt"), "Riunione alle 15")
