@@ -132,10 +132,10 @@ Partial Public Class Form1
         If IO.File.Exists(Application.StartupPath & "\Tolleranza.txt") Then
             Dim ftol As New StreamReader(Application.StartupPath & "\Tolleranza.txt")
             Dim tollerate As String = ftol.ReadLine
+            ftol.Close()
             ' The line has to be a whole number that fits in a Short. Anything else throws, and
             ' this block has no Try.
             TolleranzaMinuti = CInt(tollerate)
-            ftol.Close()
         End If
         LoadDevicesToCombobox()
         If IO.File.Exists(Application.StartupPath & "\Camma.txt") Then
@@ -183,10 +183,10 @@ Partial Public Class Form1
             Try
                 Dim fLCX As New StreamReader(Application.StartupPath & "\luncod.txt")
                 LunCod = fLCX.ReadLine
+                fLCX.Close()
                 ' A non-numeric line is swallowed by the empty Catch, and LunCodAlt keeps its
                 ' previous value.
                 LunCodAlt = CInt(LunCod)
-                fLCX.Close()
             Catch ex As Exception
 
             End Try
@@ -196,10 +196,10 @@ Partial Public Class Form1
             Try
                 Dim fcom As New StreamReader(Application.StartupPath & "\OpCommessa.txt")
                 Dim cominte As String = fcom.ReadLine
+                fcom.Close()
                 ' CBool accepts "True", "False" or a number. Other text is swallowed, and
                 ' CommessaLunga keeps its previous value.
                 CommessaLunga = CBool(cominte)
-                fcom.Close()
             Catch ex As Exception
 
             End Try

@@ -347,6 +347,7 @@ disab:
         Dim line As String
         Do While True
             line = sr.ReadLine
+            If line Is Nothing Then Exit Do
             If line.IndexOf(";") <> -1 Then
                 Dim arr() As String = line.Split(";"c)
                 If OddOrEven(arr.Length) = "pari" Then

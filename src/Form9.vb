@@ -391,6 +391,7 @@ uscita:
 
 
                 Dim generatedCode As System.Drawing.Bitmap = generataQR.Write(stringamaiuscola)
+                If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                 PictureBox1.Image = generatedCode
                 Dim nomefile As String = stringamaiuscola & "-" & DataGridView1.SelectedRows(i).Cells(1).Value.ToString
 
@@ -427,6 +428,7 @@ uscita:
 
 
                 Dim generatedCode As System.Drawing.Bitmap = generataQR.Write(stringamaiuscola)
+                If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                 PictureBox1.Image = generatedCode
                 Dim nomefile As String = stringamaiuscola & "-" & DataGridView1.Rows(i).Cells(1).Value.ToString
                 PictureBox1.Image.Save(TextBox1.Text & IO.Path.DirectorySeparatorChar & nomefile & ".jpg")

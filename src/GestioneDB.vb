@@ -109,6 +109,8 @@ Module GestioneDB
 
         risultato = 0
 
+        ' A timer still pending from an earlier call is stopped: the new one writes the latest state.
+        If Timer12 IsNot Nothing Then Timer12.Stop()
         Timer12 = New System.Windows.Forms.Timer()
 
         Timer12.Interval = 133
@@ -123,6 +125,7 @@ Module GestioneDB
 
         stato = "Libero"
 
+        If Timer12 IsNot Nothing Then Timer12.Stop()
         Timer12 = New System.Windows.Forms.Timer()
 
         Timer12.Interval = 133
