@@ -28,6 +28,12 @@ Public Class TerminaleTest
                Timbra("ABC123")
                Assert.Equal("Uscita Mario Rossi", Form1.Label3.Text)
                Assert.Matches("^ABC123;\d\d:\d\d:\d\d;\d\d:\d\d:\d\d$", File.ReadAllLines(FileOggi)(0))
+               ' With a longer code containing this one on the first row of the day's file, the stamp gets its own row.
+               File.WriteAllText(FileOggi, "XABC123;00:00:01" & vbCrLf)
+               Timbra("ABC123")
+               Assert.Equal("Entrata Mario Rossi", Form1.Label3.Text)
+               Assert.Equal("XABC123;00:00:01", File.ReadAllLines(FileOggi)(0))
+               Assert.Matches("^ABC123;\d\d:\d\d:\d\d$", File.ReadAllLines(FileOggi)(1))
            End Sub)
     End Sub
 
@@ -172,22 +178,6 @@ Public Class TerminaleRegoleTest
                Assert.Matches("^ABC123;" & oraIngresso & ":00:00;\d\d:\d\d:\d\d$", righeIeri(1))
                Assert.False(File.Exists(FileOggi))
            End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub CodiceContenutoInUnAltroHaLaSuaRiga()
-        Directory.CreateDirectory(Path.GetDirectoryName(FileOggi))
-        File.WriteAllText(FileOggi, "XABC123;00:00:01" & vbCrLf)
-        File.WriteAllText(Path.Combine(Cartella, "Tolleranza.txt"), "0")
-        Ambiente.Avvia()
-        Dipendente("ABC123", "Mario Rossi")
-        UI(Sub()
-               Timbra("ABC123")
-               Assert.Equal("Entrata Mario Rossi", Form1.Label3.Text)
-           End Sub)
-        Dim righe() As String = File.ReadAllLines(FileOggi)
-        Assert.Equal("XABC123;00:00:01", righe(0))
-        Assert.Matches("^ABC123;\d\d:\d\d:\d\d$", righe(1))
     End Sub
 
     <Fact>
