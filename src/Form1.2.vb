@@ -328,25 +328,20 @@ va1:        Next
             End If
         End If
         If chiusura = True Then Exit Sub
-        ' Reached only after Form1_Closing had the closing confirmed.
-        If InOut Then
-            Dim sw As New StreamWriter(destinazione & System.IO.Path.DirectorySeparatorChar & "CH.txt", False)
-            sw.WriteLine("SI")
-            sw.Close()
-        End If
-        Try
-            nfiIcona.Visible = False
-            nfiIcona = Nothing
-        Catch ex As Exception
+        If (MsgBox("Vuoi chiudere l'applicativo?", MsgBoxStyle.YesNo)) = MsgBoxResult.Yes Then
+            If InOut Then
+                Dim sw As New StreamWriter(destinazione & System.IO.Path.DirectorySeparatorChar & "CH.txt", False)
+                sw.WriteLine("SI")
+                sw.Close()
+            End If
+            Try
+                nfiIcona.Visible = False
+                nfiIcona = Nothing
+            Catch ex As Exception
 
-        End Try
-        chiusura = True
-        Application.Exit()
-    End Sub
-    Private Sub Form1_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        ' Asked while the window can still stay open: No cancels the closing.
-        If prova = "1" Or PassUscita = "Si" Or chiusura = True Then Exit Sub
-        If (MsgBox("Vuoi chiudere l'applicativo?", MsgBoxStyle.YesNo)) <> MsgBoxResult.Yes Then e.Cancel = True
+            End Try
+            Application.Exit()
+        End If
     End Sub
     Public Sub centra(ByVal controllo As Control)
         Dim wd As Integer, pos As Integer

@@ -211,23 +211,35 @@ Public Class ChiusuraTest
 
     <Fact>
     Public Sub ChiusuraChiedeConferma()
-        File.WriteAllText(Path.Combine(Cartella, "Tolleranza.txt"), "0")
         Ambiente.Avvia()
+        ' Impostazioni: "Primo piano" and "Chiusura con password" No, saved, then a new start.
         UI(Sub()
-               Form1.PassUscita = "No"
+               QuandoAperto(Of TimbraCam.Form8)(Sub(f)
+                                                    f.ComboBox1.Text = "No"
+                                                    f.ComboBox2.Text = "No"
+                                                    f.ComboBox3.Text = "Si"
+                                                    f.cmbDevice.Text = "Webcam cartella"
+                                                    f.Button1.PerformClick()
+                                                End Sub)
+               Amministra(Form1.ImpostazioniToolStripMenuItem)
+               Assert.Contains("Impostazioni modificate correttamente", Messaggi)
+           End Sub)
+        Ambiente.Riavvia()
+        UI(Sub()
                Dim terminale As TimbraCam.Form1 = Form1
-               ' No: the window stays open, and QR codes are still read.
+               ' No: the window closes and the program stays in the tray, whose menu opens the terminal again.
                Risposta = DialogResult.No
                terminale.Close()
                Assert.Equal({"Vuoi chiudere l'applicativo?"}, Messaggi)
-               Assert.False(terminale.IsDisposed)
-               Assert.True(terminale.Visible)
-               Dim lettore As Threading.Thread = CType(GetType(TimbraCam.Form1).GetField("decodingThread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(terminale), Threading.Thread)
-               Assert.True(lettore.IsAlive)
-               Risposta = DialogResult.Yes
-               terminale.Close()
-               Assert.Equal(2, Messaggi.Count)
                Assert.True(terminale.IsDisposed)
+               Assert.True(TimbraCam.Module1.nfiIcona.Visible)
+               TimbraCam.Module1.mnuCont1.PerformClick()
+               Assert.NotSame(terminale, Form1)
+               Assert.True(Form1.Visible)
+               Risposta = DialogResult.Yes
+               Form1.Close()
+               Assert.Equal(2, Messaggi.Count)
+               Assert.Null(TimbraCam.Module1.nfiIcona)
            End Sub)
     End Sub
 
