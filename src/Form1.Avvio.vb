@@ -168,9 +168,9 @@ Partial Public Class Form1
         ' folder. Only the exact text "Si" turns Turni on.
         If IO.File.Exists(destinazione & "\turni.txt") Then
             Dim fturni As New StreamReader(destinazione & "\turni.txt")
-            Dim lesto As String = fturni.ReadLine
+            Dim valoreTurni As String = fturni.ReadLine
             fturni.Close()
-            If lesto = "Si" Then
+            If valoreTurni = "Si" Then
                 Turni = True
             Else
                 Turni = False
@@ -181,9 +181,9 @@ Partial Public Class Form1
 
         If IO.File.Exists(Application.StartupPath & "\luncod.txt") Then
             Try
-                Dim fLCX As New StreamReader(Application.StartupPath & "\luncod.txt")
-                LunCod = fLCX.ReadLine
-                fLCX.Close()
+                Dim fluncod As New StreamReader(Application.StartupPath & "\luncod.txt")
+                LunCod = fluncod.ReadLine
+                fluncod.Close()
                 ' A non-numeric line is swallowed by the empty Catch, and LunCodAlt keeps its
                 ' previous value.
                 LunCodAlt = CInt(LunCod)
@@ -254,9 +254,9 @@ Partial Public Class Form1
                     Else
                         ' When a process named InOutAgg is already running, CH.txt in the data
                         ' folder is overwritten with NO.
-                        Dim wechiu As New StreamWriter(destinazione & System.IO.Path.DirectorySeparatorChar & "CH.txt", False)
-                        wechiu.WriteLine("NO")
-                        wechiu.Close()
+                        Dim swCH As New StreamWriter(destinazione & System.IO.Path.DirectorySeparatorChar & "CH.txt", False)
+                        swCH.WriteLine("NO")
+                        swCH.Close()
                     End If
                     ' InOut is set before AggiornaElencoInOut, so it stays True if that call
                     ' throws into the empty Catch.
@@ -324,8 +324,8 @@ Partial Public Class Form1
             ' to date on every start.
             If GestioneDB.controlla("SELECT * FROM [FinPri]", destinazione & "\DB.s3db") Then
                 LunCar1 = "SELECT * FROM [FinPri]"
-                Dim lucco1 = GestioneDB.Seleziona(LunCar1, destinazione & "\DB.s3db", "")
-                FinPri = lucco1.Tables(0).Rows(0)(0)
+                Dim dsRec = GestioneDB.Seleziona(LunCar1, destinazione & "\DB.s3db", "")
+                FinPri = dsRec.Tables(0).Rows(0)(0)
             Else
                 LunCar2 = "CREATE TABLE [FinPri] ([Codice] vARCHAR(20)  NULL PRIMARY KEY);"
                 ' When the table is created here FinPri is not assigned, so it stays Nothing until
@@ -357,9 +357,9 @@ Partial Public Class Form1
         Try
             If GestioneDB.controlla("SELECT * FROM [TipoAgg]", destinazione & "\InOut.s3db") Then
                 LunCar1 = "SELECT * FROM [TipoAgg]"
-                Dim lucco1 = GestioneDB.Seleziona(LunCar1, destinazione & "\InOut.s3db", "")
+                Dim dsRec = GestioneDB.Seleziona(LunCar1, destinazione & "\InOut.s3db", "")
                 ' Only the exact text "ogni 2 minuti" gives 2; any other value gives 1.
-                If lucco1.Tables(0).Rows(0)(0) = "ogni 2 minuti" Then
+                If dsRec.Tables(0).Rows(0)(0) = "ogni 2 minuti" Then
                     tipoAgg = 2
                 Else
                     tipoAgg = 1
@@ -410,8 +410,8 @@ Partial Public Class Form1
         If GestioneDB.controlla("SELECT * FROM [MN]", destinazione & "\DB.s3db") Then
             Try
                 LunCar1 = "SELECT * FROM [MN]"
-                Dim lucco6 = GestioneDB.Seleziona(LunCar1, destinazione & "\DB.s3db", "")
-                If lucco6.Tables(0).Rows(0)(1) = "Si" Then
+                Dim dsRec = GestioneDB.Seleziona(LunCar1, destinazione & "\DB.s3db", "")
+                If dsRec.Tables(0).Rows(0)(1) = "Si" Then
                     menuNascosto = "Si"
                     MenuStrip1.Visible = False
                 End If
@@ -428,8 +428,8 @@ Partial Public Class Form1
         If GestioneDB.controlla("SELECT * FROM [AgOr]", destinazione & "\DB.s3db") Then
             Try
                 LunCar1 = "SELECT * FROM [AgOr]"
-                Dim lucco6 = GestioneDB.Seleziona(LunCar1, destinazione & "\DB.s3db", "")
-                If lucco6.Tables(0).Rows(0)(1) = "Si" Then
+                Dim dsRec = GestioneDB.Seleziona(LunCar1, destinazione & "\DB.s3db", "")
+                If dsRec.Tables(0).Rows(0)(1) = "Si" Then
                     AgOr = "Si"
                 End If
             Catch ex As Exception
@@ -469,8 +469,8 @@ Partial Public Class Form1
         If GestioneDB.controlla("SELECT * FROM [GestioneLimite]", destinazione & "\DB.s3db") Then
             Try
                 LunCar1 = "SELECT * FROM [GestioneLimite]"
-                Dim lucco6 = GestioneDB.Seleziona(LunCar1, destinazione & "\DB.s3db", "")
-                If lucco6.Tables(0).Rows(0)(1) = "Si" Then
+                Dim dsRec = GestioneDB.Seleziona(LunCar1, destinazione & "\DB.s3db", "")
+                If dsRec.Tables(0).Rows(0)(1) = "Si" Then
                     GestioneLimiteIngressi = True
                 End If
             Catch ex As Exception
@@ -486,8 +486,8 @@ Partial Public Class Form1
         If GestioneDB.controlla("SELECT * FROM [AgEl]", destinazione & "\DB.s3db") Then
             Try
                 LunCar1 = "SELECT * FROM [AgEl]"
-                Dim lucco6 = GestioneDB.Seleziona(LunCar1, destinazione & "\DB.s3db", "")
-                If lucco6.Tables(0).Rows(0)(1) = "Si" Then
+                Dim dsRec = GestioneDB.Seleziona(LunCar1, destinazione & "\DB.s3db", "")
+                If dsRec.Tables(0).Rows(0)(1) = "Si" Then
                     AgEl = "Si"
                 End If
             Catch ex As Exception

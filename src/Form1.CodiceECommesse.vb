@@ -249,8 +249,8 @@ AggiornaCom:
             Else
                 If GestioneDB.controlla("SELECT * FROM [Commesse]", destinazione & "\DB.s3db") = True Then
                     Dim dr As DataSet = GestioneDB.Seleziona("SELECT * FROM [Commesse] WHERE Codice ='" & TextBox1.Text.ToUpper.Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
-                    Dim dico As DataSet = GestioneDB.Seleziona("SELECT * FROM [Commesse] WHERE CodiceAlternativo ='" & TextBox1.Text.ToUpper.Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
-                    If dr.Tables(0).Rows.Count = 0 And dico.Tables(0).Rows.Count = 0 Then
+                    Dim dsAlternativo As DataSet = GestioneDB.Seleziona("SELECT * FROM [Commesse] WHERE CodiceAlternativo ='" & TextBox1.Text.ToUpper.Replace("'", "''") & "'", destinazione & "\DB.s3db", "")
+                    If dr.Tables(0).Rows.Count = 0 And dsAlternativo.Tables(0).Rows.Count = 0 Then
                         dr = New DataSet
                         dr = GestioneDB.Seleziona("SELECT * FROM [Commesse] WHERE CodiceAlternativo like '" & TextBox1.Text.ToUpper.Replace("'", "''") & "%'", destinazione & "\DB.s3db", "")
                         If dr.Tables(0).Rows.Count >= 1 Then tr = True
@@ -264,8 +264,8 @@ AggiornaCom:
                             Form14.ShowDialog()
                             tr = True
                         Else
-                            If dico.Tables(0).Rows.Count = 1 Then
-                                primaCommessa = dico.Tables(0).Rows(0)(0).ToString
+                            If dsAlternativo.Tables(0).Rows.Count = 1 Then
+                                primaCommessa = dsAlternativo.Tables(0).Rows(0)(0).ToString
                                 Timer1.Stop()
                                 Me.TopMost = False
                                 Form14.ShowDialog()

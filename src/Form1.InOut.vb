@@ -60,15 +60,15 @@ Partial Public Class Form1
             Dim traccia As New StackTrace(ex, True)
             ' Append mode creates ErroreIO.txt next to the executable if it is missing, and adds
             ' to it otherwise.
-            Dim writerz As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
+            Dim objWriter As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
             Dim errore As [String] = Now & " -- " + ex.ToString() + vbCrLf
             Dim count As Integer
             For count = 0 To traccia.FrameCount - 1
                 errore += "-Assenza di connessione: " & traccia.GetFrame(count).GetMethod().Name & "Line: " & traccia.GetFrame(count).GetFileLineNumber() & "Column: " & traccia.GetFrame(count).GetFileColumnNumber() & vbCrLf
             Next
 
-            writerz.WriteLine(errore)
-            writerz.Close()
+            objWriter.WriteLine(errore)
+            objWriter.Close()
             GoTo poerror
         End Try
 
@@ -82,15 +82,15 @@ Partial Public Class Form1
             risposta = "Errore di rete"
 
             Dim traccia As New StackTrace(myexx, True)
-            Dim writerz As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
+            Dim objWriter As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
             Dim errore As [String] = Now & " -- " + myexx.ToString() + vbCrLf
             Dim count As Integer
             For count = 0 To traccia.FrameCount - 1
                 errore += "-Metodo: " & traccia.GetFrame(count).GetMethod().Name & "Line: " & traccia.GetFrame(count).GetFileLineNumber() & "Column: " & traccia.GetFrame(count).GetFileColumnNumber() & vbCrLf
             Next
 
-            writerz.WriteLine(errore)
-            writerz.Close()
+            objWriter.WriteLine(errore)
+            objWriter.Close()
             GoTo poerror
         End Try
         Dim dataStream As Stream
@@ -122,15 +122,15 @@ Partial Public Class Form1
             risposta = "Errore di rete"
 
             Dim traccia As New StackTrace(myexx, True)
-            Dim writerz As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
+            Dim objWriter As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
             Dim errore As [String] = Now & " -- " + myexx.ToString() + vbCrLf
             Dim count As Integer
             For count = 0 To traccia.FrameCount - 1
                 errore += "-Metodo: " & traccia.GetFrame(count).GetMethod().Name & "Line: " & traccia.GetFrame(count).GetFileLineNumber() & "Column: " & traccia.GetFrame(count).GetFileColumnNumber() & vbCrLf
             Next
 
-            writerz.WriteLine(errore)
-            writerz.Close()
+            objWriter.WriteLine(errore)
+            objWriter.Close()
             GoTo poerror
         End Try
 
@@ -152,24 +152,24 @@ Partial Public Class Form1
                 End If
 11:
             ElseIf metodo(0).IndexOf(",Errore:") = 0 Then
-                Dim writerz As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
+                Dim objWriter As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
                 Dim errore As [String] = Now & " - Errore WEB2 - " + metodo(0) + vbCrLf
-                writerz.WriteLine(errore)
-                writerz.Close()
+                objWriter.WriteLine(errore)
+                objWriter.Close()
             End If
         Catch myexx As System.Exception
             risposta = "Errore di rete"
 
             Dim traccia As New StackTrace(myexx, True)
-            Dim writerz As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
+            Dim objWriter As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
             Dim errore As [String] = Now & " -- " + myexx.ToString() + vbCrLf
             Dim count As Integer
             For count = 0 To traccia.FrameCount - 1
                 errore += "-Metodo: " & traccia.GetFrame(count).GetMethod().Name & "Line: " & traccia.GetFrame(count).GetFileLineNumber() & "Column: " & traccia.GetFrame(count).GetFileColumnNumber() & vbCrLf
             Next
 
-            writerz.WriteLine(errore)
-            writerz.Close()
+            objWriter.WriteLine(errore)
+            objWriter.Close()
         End Try
 
 
@@ -179,26 +179,26 @@ Partial Public Class Form1
 
                 RichTextBox1.Text = metodo(1)
             ElseIf metodo(1).IndexOf(",Errore:") = 0 Then
-                Dim writerz As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
+                Dim objWriter As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
 
                 Dim errore As [String] = Now & " - Errore WEB2 Comunicazione - " + metodo(1) + vbCrLf
-                writerz.WriteLine(errore)
-                writerz.Close()
+                objWriter.WriteLine(errore)
+                objWriter.Close()
             End If
 
 
         Catch myexx As System.Exception
             risposta = "Errore Comunicazione"
             Dim traccia As New StackTrace(myexx, True)
-            Dim writerz As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
+            Dim objWriter As New StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "ErroreIO.txt", True)
             Dim errore As [String] = Now & " -- " + myexx.ToString() + vbCrLf
             Dim count As Integer
             For count = 0 To traccia.FrameCount - 1
                 errore += "-Metodo: " & traccia.GetFrame(count).GetMethod().Name & "Line: " & traccia.GetFrame(count).GetFileLineNumber() & "Column: " & traccia.GetFrame(count).GetFileColumnNumber() & vbCrLf
             Next
 
-            writerz.WriteLine(errore)
-            writerz.Close()
+            objWriter.WriteLine(errore)
+            objWriter.Close()
         End Try
 ' Both success and every failure path end here.
 poerror:

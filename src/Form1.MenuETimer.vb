@@ -441,8 +441,8 @@ disab:
         Dim LimiteTessera As Short = 9999
 
 
-        Dim nnn As String = "SELECT * FROM [ElencoGT] WHERE Codice = '" & Replace(cod, "'", "''") & "'"
-        Dim nu As Data.DataSet = GestioneDB.Seleziona(nnn, destinazione & "\DB.s3db", "")
+        Dim sqlTessera As String = "SELECT * FROM [ElencoGT] WHERE Codice = '" & Replace(cod, "'", "''") & "'"
+        Dim nu As Data.DataSet = GestioneDB.Seleziona(sqlTessera, destinazione & "\DB.s3db", "")
 
 
         Dim dataDiScadenza As Date

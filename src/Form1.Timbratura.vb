@@ -241,9 +241,9 @@ Partial Public Class Form1
                     Next
                     If verica Then
 
-                        Dim seikolchequi As Boolean = False
+                        Dim troppoVicina As Boolean = False
                         Dim tempoin1, tempoin2, tempoin3, tempoout3 As Short
-                        Dim diffoo As Short
+                        Dim differenzaOre As Short
                         er = stringarighetta.Split(";")
                         er = stringarighetta.Split(";")
                         For i = 1 To er.Length() - 1
@@ -272,10 +272,10 @@ Partial Public Class Form1
 
                                 End If
 
-                                diffoo = tempoout3 - tempoin1
+                                differenzaOre = tempoout3 - tempoin1
                             End If
                         Next
-                        If seikolchequi = True Then
+                        If troppoVicina = True Then
                             ora = 0
                             Me.BackColor = Color.Red
                             Label2.ForeColor = Color.White
@@ -289,13 +289,13 @@ Partial Public Class Form1
                         ' of stamps already in the row plus one. For example, row "AB12;22:05" has
                         ' er.Length 2, so ora = 2, which is even and means this read is an exit.
                         ora = i
-                        ' diffoo is the current hour minus the hour of the last stamp in
-                        ' yesterday's row. With an entry at 22 and a read at 6, diffoo = -16 and
-                        ' lastho = 8, which is at most 20, so yesterday's row is closed. With an
-                        ' entry at 8 and a read at 7, lastho = 23, the row stays open and ora
+                        ' differenzaOre is the current hour minus the hour of the last stamp in
+                        ' yesterday's row. With an entry at 22 and a read at 6, differenzaOre = -16 and
+                        ' oreTrascorse = 8, which is at most 20, so yesterday's row is closed. With an
+                        ' entry at 8 and a read at 7, oreTrascorse = 23, the row stays open and ora
                         ' becomes 0.
-                        Dim lastho As Short = diffoo + 24
-                        If (ora = 2 Or ora = 4 Or ora = 6) And lastho <= 20 Then
+                        Dim oreTrascorse As Short = differenzaOre + 24
+                        If (ora = 2 Or ora = 4 Or ora = 6) And oreTrascorse <= 20 Then
                             ' With "bari", yesterday's row is closed at a fixed 21:00:00.
                             ' controllacodice stays False, so the jump still records the current
                             ' read as a new stamp in today's file.
@@ -396,7 +396,7 @@ Partial Public Class Form1
 
                 If verica Then
 
-                    Dim seikolchequi As Boolean = False
+                    Dim troppoVicina As Boolean = False
                     Dim tempoin1, tempoin2, tempoin3, tempoout3 As Short
                     er = stringarighetta.Split(";")
                     For i = 1 To er.Length() - 1
@@ -438,12 +438,12 @@ Partial Public Class Form1
                             ' the read. For example, a stamp at 08:10, a read at 08:11 and a
                             ' tolerance of 2 give 1 < 2, so the read is rejected.
                             If tempoin3 - tempoin2 < TolleranzaMinuti Then
-                                seikolchequi = True
+                                troppoVicina = True
                                 Exit For
                             End If
                         End If
                     Next
-                    If seikolchequi = True Then
+                    If troppoVicina = True Then
                         If testouno.IndexOf(";") = -1 Then
                             GoTo 17
                         End If
@@ -463,12 +463,12 @@ Partial Public Class Form1
                     Else
                         If opzioneX = "bari" Then
                             Dim adesso As String = orario()
-                            Dim bho() As String = adesso.Split(separatoree)
+                            Dim partiOra() As String = adesso.Split(separatoree)
                             ' For "bari", the second stamp taken at 15:00 or later first closes
                             ' the morning at 14:00:00 and then records the read as a new entry.
                             ' For example, "AB12;08:00:00" read at 16:00 becomes
                             ' "AB12;08:00:00;14:00:00;16:00:00" with ora = 3.
-                            If i = 2 And CInt(bho(0)) >= 15 Then
+                            If i = 2 And CInt(partiOra(0)) >= 15 Then
                                 testouno = testouno.Replace(stringarighetta, stringarighetta & ";14" & separatoree & "00" & separatoree & "00;" & adesso)
                                 i = i + 1
                             Else
@@ -668,9 +668,9 @@ Partial Public Class Form1
                         codDip = dsq.Tables(0).Rows(0).Item(3).ToString
                     End If
                 End If
-                Dim giBena As String = now2.Day
-                If giBena.Length = 1 Then
-                    giBena = "0" & giBena
+                Dim giornoAdesso As String = now2.Day
+                If giornoAdesso.Length = 1 Then
+                    giornoAdesso = "0" & giornoAdesso
                 End If
                 ' An empty employee code skips the database log and also the final input reset.
                 If codDip = "" Then GoTo 17
@@ -681,10 +681,10 @@ Partial Public Class Form1
                 End If
                 Dim Sql As String
                 If NotaCommessa <> "" Then
-                    Sql = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale], [Note]) VALUES ('" & codDip.Replace("'", "''") & "', '" & Rimpiazza(nome) & "', 'GMT1', '" & tim & "', '0', '" & giBena & "/" & mese & "/" & CStr(now2.Year) & " " & ore & ":" & minuti & ":" & second & "', '" & NotaCommessa.Replace("'", "''") & "')"
+                    Sql = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale], [Note]) VALUES ('" & codDip.Replace("'", "''") & "', '" & Rimpiazza(nome) & "', 'GMT1', '" & tim & "', '0', '" & giornoAdesso & "/" & mese & "/" & CStr(now2.Year) & " " & ore & ":" & minuti & ":" & second & "', '" & NotaCommessa.Replace("'", "''") & "')"
                     NotaCommessa = ""
                 Else
-                    Sql = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale]) VALUES ('" & codDip.Replace("'", "''") & "', '" & Rimpiazza(nome) & "', 'GMT1', '" & tim & "', '0', '" & giBena & "/" & mese & "/" & CStr(now2.Year) & " " & ore & ":" & minuti & ":" & second & "')"
+                    Sql = "INSERT INTO [Timbrature] ([CodDip], [Nome], [GMT], [IO], [Dataora], [locale]) VALUES ('" & codDip.Replace("'", "''") & "', '" & Rimpiazza(nome) & "', 'GMT1', '" & tim & "', '0', '" & giornoAdesso & "/" & mese & "/" & CStr(now2.Year) & " " & ore & ":" & minuti & ":" & second & "')"
                 End If
 
 

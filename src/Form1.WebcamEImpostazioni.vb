@@ -206,9 +206,9 @@ Partial Public Class Form1
             Dim MydataS As String = answer
             Dim MydatArray() As String = MydataS.Split("*")
             Dim pickfileData() As String = MydatArray(1).Split("+")
-            Dim Ieo As Short
-            For Ieo = 0 To UBound(pickfileData) - 1
-                Dim cliente() As String = pickfileData(Ieo).Split(";")
+            Dim indice As Short
+            For indice = 0 To UBound(pickfileData) - 1
+                Dim cliente() As String = pickfileData(indice).Split(";")
                 If cliente(3) = "" Then GoTo va2
                 Dim ssql As String = "SELECT * FROM [Elenco] WHERE CodiceFiscale = '" & cliente(3).Replace("'", "''") & "'"
                 Dim ds As DataSet = GestioneDB.Seleziona(ssql, destinazione & "\DB.s3db", "")
@@ -230,12 +230,12 @@ va2:            Dim sql As String = "SELECT * FROM [Elenco] WHERE Codice = '" & 
 va1:        Next
             Dim ds1 As DataSet = GestioneDB.Seleziona("SELECT * FROM [Elenco]", destinazione & "\DB.s3db", "")
             Dim righeElenco As Integer = ds1.Tables(0).Rows.Count
-            Dim fairfield As New StreamWriter(destinazione & "\Elenco.csv")
+            Dim swElenco As New StreamWriter(destinazione & "\Elenco.csv")
             Dim i As Short
             For i = 0 To righeElenco - 1
-                fairfield.WriteLine(ds1.Tables(0).Rows(i).Item(0) & ";" & ds1.Tables(0).Rows(i).Item(1))
+                swElenco.WriteLine(ds1.Tables(0).Rows(i).Item(0) & ";" & ds1.Tables(0).Rows(i).Item(1))
             Next
-            fairfield.Close()
+            swElenco.Close()
         Catch ex As Exception
             Dim sw As StreamWriter = New StreamWriter(destinazione & System.IO.Path.DirectorySeparatorChar & "Errore.txt", True)
             sw.WriteLine("Errore in aggiorna elenco InOut - " & ex.ToString)

@@ -161,18 +161,18 @@ Public Class Form13
     ''' Returns an empty string when no control matches, so that column is written as ''.
     ''' </summary>
     Public Function TrovaText(ByVal testo As String) As String
-        Dim sss As String = ""
+        Dim risultato As String = ""
         For Each ctrl As Control In Me.Controls
             If TypeOf ctrl Is TextBox And ctrl.Name = testo + "TextBox" Then
-                sss = ctrl.Text
+                risultato = ctrl.Text
                 Exit For
             End If
             If TypeOf ctrl Is MaskedTextBox And ctrl.Name = testo + "TextBox" Then
-                sss = ctrl.Text
+                risultato = ctrl.Text
                 Exit For
             End If
         Next
-        Return sss
+        Return risultato
     End Function
     ''' <summary>
     ''' Column 0 is the key, so it is left out of SET and used only in WHERE, e.g. UPDATE [Commesse]

@@ -44,8 +44,8 @@ Public Class Form30
         ' full table that the save buttons search.
         aggiorna()
 
-        Dim sello As String = "SELECT * FROM [GestioneLimite]"
-        Dim aziendeset As DataSet = GestioneDB.Seleziona(sello, Form1.destinazione & "\DB.s3db", "")
+        Dim sqlLimite As String = "SELECT * FROM [GestioneLimite]"
+        Dim aziendeset As DataSet = GestioneDB.Seleziona(sqlLimite, Form1.destinazione & "\DB.s3db", "")
         ' The on/off flag is the second column of the first GestioneLimite row. "Si" means on, and
         ' anything else shows as off. Salva_Click writes the row with Codice "01".
         If aziendeset.Tables(0).Rows(0)(1) = "Si" Then
@@ -361,10 +361,10 @@ Public Class Form30
             If Not trovato Then
                 ' If neither matches, the line is looked up as a CodiceFiscale in Elenco. It is
                 ' used only when exactly one row matches.
-                Dim dino As DataSet = GestioneDB.Seleziona("SELECT * FROM [Elenco] WHERE CodiceFiscale='" & riga.Replace("'", "''") & "'", Form1.destinazione & "\DB.s3db", "")
+                Dim dsCodFisc As DataSet = GestioneDB.Seleziona("SELECT * FROM [Elenco] WHERE CodiceFiscale='" & riga.Replace("'", "''") & "'", Form1.destinazione & "\DB.s3db", "")
                 Try
-                    If dino.Tables(0).Rows.Count = 1 Then
-                        codiceDB = dino.Tables(0).Rows(0)(0)
+                    If dsCodFisc.Tables(0).Rows.Count = 1 Then
+                        codiceDB = dsCodFisc.Tables(0).Rows(0)(0)
                         trovato = True
                     End If
                 Catch ex As Exception
