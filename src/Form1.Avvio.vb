@@ -27,7 +27,7 @@ Partial Public Class Form1
         keySize = 256
         decripta()
         Dim AA As Integer
-        Dim CC, MN, LunCod, LunCar1, LunCar2, Letto As String
+        Dim CC, LunCod, LunCar1, LunCar2, Letto As String
         Dim a = Application.StartupPath
         ' destinazione may already hold a value here. An empty value or a folder that doesn't
         ' exist falls back to GiorniPresenze under the program folder.
@@ -508,11 +508,11 @@ Partial Public Class Form1
             ' TextBox1 is read-only while aggInOutEl and popolalista run, and writable again
             ' afterwards.
             TextBox1.ReadOnly = True
-            Dim lucco = aggInOutEl("")
+            aggInOutEl("")
             popolalista()
             TextBox1.ReadOnly = False
         ElseIf InOut = True Then
-            Dim lucco = aggInOutEl("")
+            aggInOutEl("")
         End If
 
         ' This column is added after aggInOutEl has already run against Timbrature.
@@ -565,7 +565,6 @@ Partial Public Class Form1
     ''' outcomes.
     ''' </summary>
     Public Function elenco() As String()
-        Dim ris As String
         Try
             Dim whereIsFile As String = destinazione
             Dim fi As New StreamReader(whereIsFile & System.IO.Path.DirectorySeparatorChar & "Elenco.csv")

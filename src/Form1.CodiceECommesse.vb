@@ -399,7 +399,6 @@ AggiornaCom:
     End Function
     Function orarioDario() As String
 
-        Dim ua As Globalization.CultureInfo
         Dim ora As String = ""
         Dim min As String
         Dim sec As String

@@ -482,7 +482,7 @@ disab:
         Label3.Text = "Aggiornamento dati in corso.."
         TextBox1.ReadOnly = True
 
-        Dim cc As String = aggInOutEl("")
+        aggInOutEl("")
 
         popolalista()
         TextBox1.ReadOnly = False
@@ -492,7 +492,7 @@ disab:
 
     Private Sub Timer8_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer8.Tick
         TextBox1.ReadOnly = True
-        Dim cc As String = aggInOutEl("")
+        aggInOutEl("")
 
         popolalista()
         TextBox1.ReadOnly = False

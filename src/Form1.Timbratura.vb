@@ -696,9 +696,9 @@ Partial Public Class Form1
                 GestioneDB.Aggiorna2(Sql, destinazione & "\InOut.s3db", "")
 
                 If tipoAgg = 1 Then
-                    Maino(True)
+                    AvviaInvioTimbrature(True)
                 Else
-                    Maino(False)
+                    AvviaInvioTimbrature(False)
                 End If
 
             End If

@@ -157,7 +157,6 @@ Public Class Form30
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
 
-        Dim tryonvertidata As String = DataLimiteTextBox.Text
 
         ' An empty masked date reads "  /  /". It is accepted and stored as '' so the date limit
         ' is cleared.
@@ -315,7 +314,6 @@ Public Class Form30
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim percorso As String = Nothing
 
-        Dim tryonvertidata As String = DataLimiteTextBox.Text
 
         If IsDate(DataLimiteTextBox.Text) Then
         ElseIf DataLimiteTextBox.Text <> "  /  /" Then
@@ -391,7 +389,6 @@ Public Class Form30
 
     Private Sub Button6_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
 
-        Dim tryonvertidata As String = DataLimiteTextBox.Text
 
         If IsDate(DataLimiteTextBox.Text) Then
         ElseIf DataLimiteTextBox.Text <> "  /  /" Then

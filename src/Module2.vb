@@ -6,24 +6,23 @@ Module Module2
     Private GiàControllati As String = "*"
     Private intervallo As Int16 = 120 'intervallo in sec di controllo timbrature
     Friend mostra As Boolean = False
-#Region "minoveloce"
+#Region "Invio timbrature"
     Friend WithEvents Timer122 As Timer
     Private oggi As Int16
     Private cartella As String
-    Public Sub Maino(ByVal veloce As Boolean)
+    Public Sub AvviaInvioTimbrature(ByVal veloce As Boolean)
         Dim risultato As String
         cartella = Form1.destinazione
         risultato = ""
         InOutID = Form1.InOutID
         oggi = Today.Day
         Dim my_delegate As MyDelegate
-        Dim my_delegate2 As MyDelegate2
         Timer122 = New Timer
         Timer122.Interval = intervallo * 1000
         Timer122.Start()
         If veloce = True Then
             my_delegate = New MyDelegate(AddressOf aggInOut)
-            Dim hand As IAsyncResult = my_delegate.BeginInvoke("hello world", Nothing, Nothing)
+            my_delegate.BeginInvoke("hello world", Nothing, Nothing)
             'funzione lanciata su thread che accede al db con command
         Else
         End If
@@ -31,7 +30,7 @@ Module Module2
 
     End Sub
 
-    Public Sub MaiSi(ByVal intervallo As Int16)
+    Public Sub AvviaAggiornamentoPresenti(ByVal intervallo As Int16)
         InOutID = Form1.InOutID
 
         Timer123 = New Timer
@@ -39,7 +38,6 @@ Module Module2
         Timer123.Start()
     End Sub
     Public Function aggInOut(ByVal parametro As String) As String
-        Dim Dati() As Byte
         Dim request As Stream
         Dim giorno As String
         Dim MyData As DataSet
@@ -47,7 +45,6 @@ Module Module2
         Dim MyData3 As DataSet
         Dim con As String
         Dim Errore As String = ""
-        Dim Errore2 As String
         Dim url As String
         Dim parameters As String
         Dim what As String = ""
@@ -65,9 +62,6 @@ Module Module2
         Dim data2 As String
         Dim a2 As Short
         Dim splitrec2() As String
-        Dim okmax As Int16
-        Dim okmas As Int16
-        Dim ente As String
 
         Try
             MyData = GestioneDB.Seleziona("SELECT * FROM [Salvati] Order by ID", cartella + "\Salvati.s3db", "")
@@ -430,12 +424,12 @@ labela:
         'tick del timer per aggiornare
         Dim my_delegate As MyDelegate
         my_delegate = New MyDelegate(AddressOf aggInOut)
-        Dim hand As IAsyncResult = my_delegate.BeginInvoke("hello world", Nothing, Nothing)
+        my_delegate.BeginInvoke("hello world", Nothing, Nothing)
 
     End Sub
     Delegate Function MyDelegate(ByVal text As String) As String
 #End Region
-#Region "agginutavattene"
+#Region "Presenti InOut"
 
     Friend WithEvents Timer123 As Timer
     Private okag As Boolean
@@ -443,17 +437,13 @@ labela:
         'entra in funzione
         Dim my_delegate2 As MyDelegate2
         my_delegate2 = New MyDelegate2(AddressOf aggInOutEl2)
-        Dim hand As IAsyncResult = my_delegate2.BeginInvoke("hello world", Nothing, Nothing)
+        my_delegate2.BeginInvoke("hello world", Nothing, Nothing)
         Timer123.Stop()
 
     End Sub
     Public Function aggInOutEl2(ByVal parametro As String) As String
-        Dim Dati() As Byte
         Dim request As Stream
-        Dim con As String
         Dim Errore As String = ""
-        Dim Errore2 As String
-        Dim Timbraturea() As String
 
         Dim url As String
         Dim parameters As String
@@ -463,24 +453,11 @@ labela:
         Dim ril As String
         Dim PresentiOnline2 As String = PresentiOnline
         Dim Azioni() As String
-        Dim j As Int16
         Dim ultID As Integer = 0
         Dim utente As String = ""
         Dim ress As String
 
-        Dim o1 As Double
-        Dim o2 As Double
-        Dim ressalvo As Boolean
-        Dim data2 As String
-        Dim a2 As Short
-        Dim splitrec2() As String
-        Dim okmax As Int16
-        Dim okmas As Int16
 
-        Dim MyData As DataSet
-        Dim MyData2 As DataSet
-        Dim MyData3 As DataSet
-        Dim ente As String
 
         ultID = 0
         utente = ""
@@ -491,7 +468,6 @@ labela:
 
         ress = ""
 
-        what = what
         System.Net.ServicePointManager.Expect100Continue = False
 
         req = WebRequest.Create(url)
