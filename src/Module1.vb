@@ -38,14 +38,10 @@ Module Module1
     Public Sub FormOnTop(ByVal frm As Form, ByVal VF As Boolean)
 
         ' Imposta la finestra al primo piano
-        Const SWP_NOMOVE As Int32 = &H2
-        Const SWP_NOSIZE As Int32 = &H1
-        Const HWND_TOPMOST As Int32 = -1
-        Const HWND_NOTOPMOST As Int32 = -2
 
         'Discriminazioni per VF: True oppure False
         Select Case VF
-            Case (True = False) ' Solo al NO
+            Case False ' Solo al NO
                 SetWindowPos(frm.Handle, HWND_NOTOPMOST, 0, 0, 0, 0, (SWP_NOMOVE Or SWP_NOSIZE Or SWP_NOACTIVATE Or SWP_SHOWWINDOW))
             Case True ' Solo al SI
                 SetWindowPos(frm.Handle, HWND_TOPMOST, 0, 0, 0, 0, (SWP_NOMOVE Or SWP_NOSIZE Or SWP_NOACTIVATE Or SWP_SHOWWINDOW))
