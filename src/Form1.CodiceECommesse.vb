@@ -110,9 +110,9 @@ Partial Public Class Form1
                 XP = False
             End If
         End If
-        Dim fileoe64 As New IO.StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "foto.txt", False)
-        fileoe64.WriteLine(destinazione & "\foto\" & nomefile & estensione)
-        fileoe64.Close()
+        Dim filefoto As New IO.StreamWriter(Application.StartupPath & Path.DirectorySeparatorChar & "foto.txt", False)
+        filefoto.WriteLine(destinazione & "\foto\" & nomefile & estensione)
+        filefoto.Close()
 
         If XP = True Then
             Try
