@@ -157,7 +157,6 @@ Public Class Form30
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
 
-
         ' An empty masked date reads "  /  /". It is accepted and stored as '' so the date limit
         ' is cleared.
         If IsDate(DataLimiteTextBox.Text) Then
@@ -314,7 +313,6 @@ Public Class Form30
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim percorso As String = Nothing
 
-
         If IsDate(DataLimiteTextBox.Text) Then
         ElseIf DataLimiteTextBox.Text <> "  /  /" Then
             MsgBox("La data limite non è corretta")
@@ -388,7 +386,6 @@ Public Class Form30
     End Sub
 
     Private Sub Button6_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
-
 
         If IsDate(DataLimiteTextBox.Text) Then
         ElseIf DataLimiteTextBox.Text <> "  /  /" Then

@@ -457,8 +457,6 @@ labela:
         Dim utente As String = ""
         Dim ress As String
 
-
-
         ultID = 0
         utente = ""
         url = "http://www.attendance-portal.example/it/RilVirPres.aspx"
